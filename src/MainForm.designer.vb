@@ -1,0 +1,56 @@
+Partial Class MainForm
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents MenuSaveWave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZoomIn As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuZoomOut As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents MenuSwapWave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_TL As System.Windows.Forms.Label
+    Friend WithEvents L_TR As System.Windows.Forms.Label
+    Friend WithEvents L_T As System.Windows.Forms.Label
+    Friend WithEvents L_F As System.Windows.Forms.Label
+    Friend WithEvents L_Funit As System.Windows.Forms.Label
+    Friend WithEvents TimeScroll As System.Windows.Forms.HScrollBar
+    Friend WithEvents MenuZoomFull As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents T_vmax As System.Windows.Forms.TextBox
+    Friend WithEvents T_vmin As System.Windows.Forms.TextBox
+    Friend WithEvents L_Vpp As System.Windows.Forms.Label
+    Friend WithEvents L_Vmax As System.Windows.Forms.Label
+    Friend WithEvents L_Vmin As System.Windows.Forms.Label
+    Friend WithEvents L_V1 As System.Windows.Forms.Label
+    Friend WithEvents L_V2 As System.Windows.Forms.Label
+    Friend WithEvents L_V As System.Windows.Forms.Label
+    Friend WithEvents L_Vppunit As System.Windows.Forms.Label
+    Friend WithEvents L_Vmaxunit As System.Windows.Forms.Label
+    Friend WithEvents L_Vminunit As System.Windows.Forms.Label
+    Friend WithEvents L_Offsetunit As System.Windows.Forms.Label
+    Friend WithEvents G_SampleFreq As System.Windows.Forms.GroupBox
+    Friend WithEvents G_Amplitude As System.Windows.Forms.GroupBox
+    Friend WithEvents G_PageSelect As System.Windows.Forms.GroupBox
+    Friend WithEvents MenuProjectNew As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WaverADToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuOptions As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuInfo As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuUpload As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem2 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripMenuItem3 As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuViewConsole As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuAddControl As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents DrehFreq As WaverAD.TurnKnob
+    Friend WithEvents DrehAmp As WaverAD.TurnKnob
+    Friend WithEvents MenuExtProg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuClearWave As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents L_Clk As System.Windows.Forms.Label
+    Friend WithEvents ByteVal0 As System.Windows.Forms.Label
+    Friend WithEvents ByteVal1 As System.Windows.Forms.Label
+    Friend WithEvents C_Sequenced As System.Windows.Forms.CheckBox
+    Friend WithEvents MenuRun As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuStop As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuRewind As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuPause As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents R_Step As System.Windows.Forms.RadioButton
+    Friend WithEvents MenuFFTAnz As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents MenuExit As System.Windows.Forms.ToolStripMenuItem
+End Class
