@@ -460,7 +460,7 @@ Partial Public Class MainForm
                 Me.Controls.Add(IntF(i, j))
                 Me.Controls.Add(BitVal(i, j))
                 ' Only the name label reacts to clicks. The value label next to it has no handler.
-                AddHandler IntF(i, j).Click, AddressOf F_ControlClick
+                AddHandler IntF(i, j).Click, AddressOf ChangeDigLabel
             Next
         Next
 

@@ -4,6 +4,8 @@ Imports System.IO.Ports
 Partial Public Class MainForm
     Inherits System.Windows.Forms.Form
 
+    Private Const graphTrennung As Integer = 0
+
 
     Private Sub R_Digital_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles R_Digital.CheckedChanged
         Dim i As Byte

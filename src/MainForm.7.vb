@@ -318,7 +318,7 @@ Partial Public Class MainForm
 
         screengraph.Dispose()
 
-        Anzeige.Image = Me.screencopy
+        Anzeige.Image = screencopy
 
     End Sub
 

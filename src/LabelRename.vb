@@ -1,0 +1,2 @@
+Public Class LabelRename
+End Class

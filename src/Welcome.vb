@@ -1,0 +1,2 @@
+Public Class Welcome
+End Class

@@ -1,0 +1,226 @@
+Imports System.IO
+Imports System.Reflection
+Imports System.Threading
+Imports Microsoft.Win32
+
+<Assembly: CollectionBehavior(DisableTestParallelization:=True)>
+
+''' <summary>
+''' Starts the program through its own start (My.MyApplication.Run) on one STA thread, as a user
+''' starts it, and hands the tests onto that thread. The default instances of the forms live on
+''' that thread only, so every look at them goes through Ui. Dialogs that an action opens are
+''' answered one after the other by Drive.
+''' </summary>
+Friend Module Programm
+    Private UiThread As Thread
+    Private Marshaller As Control
+    Private ReadOnly StartRequest As New AutoResetEvent(False)
+    Private ReadOnly Ended As New ManualResetEventSlim(True)
+    Private StartFehler As Exception
+    Public ReadOnly Home As String = Environment.GetFolderPath(Environment.SpecialFolder.Personal)
+    Public ReadOnly WorkDir As String = Path.Combine(Home, "work")
+    Public ReadOnly AppDir As String = AppDomain.CurrentDomain.BaseDirectory
+
+    ' Started on first use, outside the module's initialisation, which the thread itself needs.
+    Private Sub Init()
+        If UiThread IsNot Nothing Then Exit Sub
+        Directory.CreateDirectory(WorkDir)
+        Environment.CurrentDirectory = WorkDir
+        Dim bereit As New ManualResetEventSlim(False)
+        UiThread = New Thread(Sub()
+                                  Marshaller = New Control()
+                                  Marshaller.CreateControl()
+                                  bereit.Set()
+                                  Do
+                                      StartRequest.WaitOne()
+                                      Try
+                                          Call New Global.WaverAD.My.MyApplication().Run(New String() {})
+                                      Catch ex As Exception
+                                          StartFehler = ex
+                                      End Try
+                                      Ended.Set()
+                                  Loop
+                              End Sub)
+        UiThread.SetApartmentState(ApartmentState.STA)
+        UiThread.IsBackground = True
+        UiThread.Start()
+        bereit.Wait()
+    End Sub
+
+    ''' <summary>The program's default form instances (on its thread).</summary>
+    Public ReadOnly Property Forms As Global.WaverAD.My.MyProject.MyForms
+        Get
+            Return Global.WaverAD.My.MyProject.Forms
+        End Get
+    End Property
+
+    Public ReadOnly Property Main As Global.WaverAD.MainForm
+        Get
+            Return Forms.MainForm
+        End Get
+    End Property
+
+    Public Function Ui(Of T)(ByVal f As Func(Of T)) As T
+        Init()
+        Return CType(Marshaller.Invoke(f), T)
+    End Function
+
+    Public Sub Ui(ByVal a As Action)
+        Init()
+        Marshaller.Invoke(a)
+    End Sub
+
+    Public Function Running() As Boolean
+        Return Not Ended.IsSet
+    End Function
+
+    ''' <summary>
+    ''' The registry flag of the licence (Nothing removes it) and the options file that the
+    ''' program reads from its working folder (Nothing removes it).
+    ''' </summary>
+    Public Sub Prepare(ByVal LicenceFlag As Object, ByVal LanguageFile As String)
+        Init()
+        Dim Schluessel As RegistryKey = Registry.CurrentUser.CreateSubKey("Software\FenriRo\WaverAD")
+        If LicenceFlag Is Nothing Then Schluessel.DeleteValue("WaverAD12_001", False) Else Schluessel.SetValue("WaverAD12_001", LicenceFlag, RegistryValueKind.DWord)
+        Schluessel.Close()
+        Dim Optionen As String = Path.Combine(WorkDir, "Options.kwo")
+        If LanguageFile Is Nothing Then
+            File.Delete(Optionen)
+        Else
+            File.WriteAllLines(Optionen, New String() {"1.0:KWO-WaverAD Options File", "Do not modify", "ALL", Path.Combine(AppDir, LanguageFile), WorkDir, WorkDir, "4.15/-3.84/4.82/-4.70/0.00"})
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Ends a running program through its Exit menu, answering nothing.
+    ''' </summary>
+    Public Sub Quit()
+        If Running() Then
+            Marshaller.BeginInvoke(Sub() Main.MenuExit.PerformClick())
+            If Not Ended.Wait(20000) Then Throw New TimeoutException("the program did not end")
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Starts the program and answers the dialogs that its start opens; returns once the main
+    ''' window is set up, or the program has ended again.
+    ''' </summary>
+    Public Sub Start(ByVal ParamArray Answers() As Action(Of Form))
+        Init()
+        Quit()
+        EigeneDefs.AfterInit = False
+        StartFehler = Nothing
+        Ended.Reset()
+        StartRequest.Set()
+        For Each Antwort In Answers
+            Answer(WaitForDialog(Ended), Antwort)
+        Next
+        Dim Bis As Date = Now.AddSeconds(30)
+        Do Until Ended.IsSet OrElse Ui(Function() EigeneDefs.AfterInit AndAlso Main.Visible)
+            If Now > Bis Then Throw New TimeoutException("the main window did not open: " & OpenDialogs())
+            Thread.Sleep(50)
+        Loop
+        If StartFehler IsNot Nothing Then Throw New Exception("start failed", StartFehler)
+    End Sub
+
+    ''' <summary>
+    ''' The usual session: licence accepted, English, and the device stand-in's lock message (its
+    ''' default firmware code) answered. A running session is kept.
+    ''' </summary>
+    Public Sub EnsureStarted()
+        If Running() Then Exit Sub
+        Prepare(1, "English.kwl")
+        Start()
+        Answer(WaitForDialog(Nothing, 10000), AddressOf Confirm)
+        Dim Bis As Date = Now.AddSeconds(10)
+        Do Until Ui(Function() Main.L_HWStatus.Text = Text_HardwareOffline)
+            If Now > Bis Then Throw New TimeoutException("the device did not answer")
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
+    ''' <summary>
+    ''' Runs Act on the program's thread without waiting, answers each modal window that it opens
+    ''' in turn, then waits for Act to end.
+    ''' </summary>
+    Public Sub Drive(ByVal Act As Action, ByVal ParamArray Answers() As Action(Of Form))
+        Dim Fertig As New ManualResetEventSlim(False)
+        Dim Fehler As Exception = Nothing
+        Marshaller.BeginInvoke(Sub()
+                                   Try
+                                       Act()
+                                   Catch ex As Exception
+                                       Fehler = ex
+                                   Finally
+                                       Fertig.Set()
+                                   End Try
+                               End Sub)
+        For Each Antwort In Answers
+            Answer(WaitForDialog(Fertig), Antwort)
+        Next
+        If Not Fertig.Wait(60000) Then Throw New TimeoutException("still open: " & OpenDialogs())
+        If Fehler IsNot Nothing Then Throw New Exception("action failed", Fehler)
+    End Sub
+
+    Private Function OpenDialogs() As String
+        Return String.Join(", ", Ui(Function() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).Select(Function(f) f.GetType().Name & " " & f.Text & " " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f))).ToArray()))
+    End Function
+
+    Private Function WaitForDialog(ByVal Halt As ManualResetEventSlim, Optional ByVal Timeout As Integer = 30000) As Form
+        Dim Bis As Date = Now.AddMilliseconds(Timeout)
+        Do
+            Dim Gefunden As Form = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal))
+            If Gefunden IsNot Nothing Then Return Gefunden
+            If Halt IsNot Nothing AndAlso Halt.IsSet Then Throw New Exception("no dialog opened")
+            If Now > Bis Then Throw New TimeoutException("no dialog opened")
+            Thread.Sleep(50)
+        Loop
+    End Function
+
+    ' Answers the dialog on the program's thread, then waits until it has closed.
+    Private Sub Answer(ByVal Dialog As Form, ByVal Antwort As Action(Of Form))
+        Ui(Sub() Antwort(Dialog))
+        Dim Bis As Date = Now.AddSeconds(20)
+        Do While Ui(Function() Dialog.Visible AndAlso Dialog.Modal)
+            If Now > Bis Then Throw New TimeoutException("dialog stayed open: " & Dialog.Text)
+            Thread.Sleep(20)
+        Loop
+    End Sub
+
+    ' ---- Answers
+
+    Public Sub Confirm(ByVal Dialog As Form)
+        Dialog.DialogResult = DialogResult.OK
+    End Sub
+
+    ''' <summary>Confirms a message box and keeps its text.</summary>
+    Public Function Message(ByVal Texte As List(Of String)) As Action(Of Form)
+        Return Sub(Dialog)
+                   Texte.Add(CStr(Dialog.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(Dialog)))
+                   Dialog.DialogResult = DialogResult.OK
+               End Sub
+    End Function
+
+    ''' <summary>Types a full path into a file dialog and presses its Open or Save button.</summary>
+    Public Function FileName(ByVal Dialog As FileDialog, ByVal Pfad As String) As Action(Of Form)
+        Return Sub(f)
+                   Dim Felder As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", Felder).GetValue(Dialog), ComboBox).Text = Pfad
+                   CType(GetType(FileDialog).GetField("openSaveButton", Felder).GetValue(Dialog), Button).PerformClick()
+               End Sub
+    End Function
+
+    Public Function Click(ByVal Knopf As Func(Of Form, Button)) As Action(Of Form)
+        Return Sub(f) Knopf(f).PerformClick()
+    End Function
+End Module
+
+''' <summary>
+''' What the device stand-in holds, read back through its test exports.
+''' </summary>
+Friend Module Geraet
+    Declare Sub WaverAD_SetFirmwareCode Lib "FTD2XX.DLL" (ByVal Code As Integer)
+    Declare Function WaverAD_PageByte Lib "FTD2XX.DLL" (ByVal Page As Integer, ByVal Index As Integer) As Integer
+    Declare Function WaverAD_Register Lib "FTD2XX.DLL" (ByVal Command As Integer) As Integer
+    Declare Function WaverAD_UserData Lib "FTD2XX.DLL" (ByVal Back As Integer) As Integer
+End Module
