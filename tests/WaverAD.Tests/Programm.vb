@@ -50,6 +50,8 @@ Friend Module Programm
     ''' <summary>The program's default form instances (on its thread).</summary>
     Public ReadOnly Property Forms As Global.WaverAD.My.MyProject.MyForms
         Get
+            ' Elsewhere My.Forms would make new instances for the asking thread.
+            If Thread.CurrentThread IsNot UiThread Then Throw New InvalidOperationException("only on the program's thread")
             Return Global.WaverAD.My.MyProject.Forms
         End Get
     End Property
@@ -128,15 +130,27 @@ Friend Module Programm
     ''' default firmware code) answered. A running session is kept.
     ''' </summary>
     Public Sub EnsureStarted()
-        If Running() Then Exit Sub
+        If Running() AndAlso Not Ui(Function() Main.L_HWStatus.Text = Text_HardwareReady) Then Exit Sub
         Prepare(1, "English.kwl")
         Start()
-        Answer(WaitForDialog(Nothing, 10000), AddressOf Confirm)
-        Dim Bis As Date = Now.AddSeconds(10)
-        Do Until Ui(Function() Main.L_HWStatus.Text = Text_HardwareOffline)
-            If Now > Bis Then Throw New TimeoutException("the device did not answer")
-            Thread.Sleep(50)
-        Loop
+        AnswerNext(AddressOf Confirm)
+        WaitFor(Function() Main.L_HWStatus.Text = Text_HardwareOffline)
+    End Sub
+
+    ''' <summary>
+    ''' A session whose device the test has unlocked by its own call (firmware code 2), so that it
+    ''' is set up in full and reports "Hardware ready".
+    ''' </summary>
+    Public Sub EnsureReady()
+        If Running() AndAlso Ui(Function() Main.L_HWStatus.Text = Text_HardwareReady) Then Exit Sub
+        Prepare(1, "English.kwl")
+        WaverAD_SetFirmwareCode(2)
+        Try
+            Start()
+            WaitFor(Function() Main.L_HWStatus.Text = Text_HardwareReady)
+        Finally
+            WaverAD_SetFirmwareCode(1)
+        End Try
     End Sub
 
     ''' <summary>
@@ -177,12 +191,28 @@ Friend Module Programm
         Loop
     End Function
 
+    ''' <summary>Answers the next modal window, one that no action of the test opens (a timer's).</summary>
+    Public Sub AnswerNext(ByVal Antwort As Action(Of Form), Optional ByVal Timeout As Integer = 10000)
+        Answer(WaitForDialog(Nothing, Timeout), Antwort)
+    End Sub
+
+    ''' <summary>Waits until the condition, read on the program's thread, holds.</summary>
+    Public Sub WaitFor(ByVal Bedingung As Func(Of Boolean), Optional ByVal Sekunden As Integer = 10)
+        Dim Bis As Date = Now.AddSeconds(Sekunden)
+        Do Until Ui(Bedingung)
+            If Now > Bis Then Throw New TimeoutException()
+            Thread.Sleep(50)
+        Loop
+    End Sub
+
     ' Answers the dialog on the program's thread, then waits until it has closed.
     Private Sub Answer(ByVal Dialog As Form, ByVal Antwort As Action(Of Form))
+        ' A dialog fills itself once shown (a file dialog its folder list): it settles first.
+        Thread.Sleep(300)
         Ui(Sub() Antwort(Dialog))
         Dim Bis As Date = Now.AddSeconds(20)
         Do While Ui(Function() Dialog.Visible AndAlso Dialog.Modal)
-            If Now > Bis Then Throw New TimeoutException("dialog stayed open: " & Dialog.Text)
+            If Now > Bis Then Throw New TimeoutException("dialog stayed open: " & OpenDialogs())
             Thread.Sleep(20)
         Loop
     End Sub
@@ -202,16 +232,56 @@ Friend Module Programm
     End Function
 
     ''' <summary>Types a full path into a file dialog and presses its Open or Save button.</summary>
-    Public Function FileName(ByVal Dialog As FileDialog, ByVal Pfad As String) As Action(Of Form)
+    Public Function FileName(ByVal Dialog As Func(Of FileDialog), ByVal Pfad As String) As Action(Of Form)
         Return Sub(f)
                    Dim Felder As BindingFlags = BindingFlags.NonPublic Or BindingFlags.Instance
-                   CType(GetType(FileDialog).GetField("fileNameComboBox", Felder).GetValue(Dialog), ComboBox).Text = Pfad
-                   CType(GetType(FileDialog).GetField("openSaveButton", Felder).GetValue(Dialog), Button).PerformClick()
+                   CType(GetType(FileDialog).GetField("fileNameComboBox", Felder).GetValue(Dialog()), ComboBox).Text = Pfad
+                   CType(GetType(FileDialog).GetField("openSaveButton", Felder).GetValue(Dialog()), Button).PerformClick()
                End Sub
     End Function
 
     Public Function Click(ByVal Knopf As Func(Of Form, Button)) As Action(Of Form)
         Return Sub(f) Knopf(f).PerformClick()
+    End Function
+
+    ' ---- User input that has no Perform method: the control raises its own mouse events.
+
+    Public Sub Mouse(ByVal Ziel As Control, ByVal Ereignis As String, ByVal Taste As MouseButtons, ByVal X As Integer, ByVal Y As Integer)
+        GetType(Control).GetMethod("On" & Ereignis, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Ziel, New Object() {New MouseEventArgs(Taste, 1, X, Y, 0)})
+    End Sub
+
+    ''' <summary>A left click (down, up, click) at X, Y, as Windows Forms raises it.</summary>
+    Public Sub LeftClick(ByVal Ziel As Control, Optional ByVal X As Integer = 5, Optional ByVal Y As Integer = 5)
+        Mouse(Ziel, "MouseDown", MouseButtons.Left, X, Y)
+        Mouse(Ziel, "MouseUp", MouseButtons.Left, X, Y)
+        Mouse(Ziel, "Click", MouseButtons.Left, X, Y)
+        Mouse(Ziel, "MouseClick", MouseButtons.Left, X, Y)
+    End Sub
+
+    Public Sub SelectPage(ByVal Seite As Integer)
+        Ui(Sub() LeftClick(PageLabel(Seite)))
+    End Sub
+
+    ''' <summary>Loads a waveform file into the active page through the menu and its file dialog.</summary>
+    Public Sub LoadWave(ByVal Datei As String, ByVal ParamArray Weitere() As Action(Of Form))
+        Drive(Sub() Main.MenuLoadWave.PerformClick(), New Action(Of Form)() {FileName(Function() Main.OpenFileDialog1, Datei)}.Concat(Weitere).ToArray())
+    End Sub
+
+    Public Function WorkFile(ByVal Name As String) As String
+        Dim Pfad As String = Path.Combine(WorkDir, Name)
+        File.Delete(Pfad)
+        Return Pfad
+    End Function
+
+    ''' <summary>A two-column .csv: column 0 counts up, column 1 counts down, 8192 lines.</summary>
+    Public Function RampCsv(ByVal Name As String) As String
+        Dim Pfad As String = WorkFile(Name)
+        File.WriteAllLines(Pfad, Enumerable.Range(0, 8192).Select(Function(i) (i Mod 256) & "," & (255 - i Mod 256)))
+        Return Pfad
+    End Function
+
+    Public Function Data(ByVal Seite As Integer, ByVal Schnittstelle As Integer, ByVal Index As Integer) As Byte
+        Return EigeneDefs.DataSet(Seite, Schnittstelle, Index)
     End Function
 End Module
 
@@ -223,4 +293,6 @@ Friend Module Geraet
     Declare Function WaverAD_PageByte Lib "FTD2XX.DLL" (ByVal Page As Integer, ByVal Index As Integer) As Integer
     Declare Function WaverAD_Register Lib "FTD2XX.DLL" (ByVal Command As Integer) As Integer
     Declare Function WaverAD_UserData Lib "FTD2XX.DLL" (ByVal Back As Integer) As Integer
+    ' The D2XX call itself: the device is gone for the program, as when it is unplugged.
+    Declare Function FT_Close Lib "FTD2XX.DLL" (ByVal Handle As IntPtr) As Integer
 End Module

@@ -1,0 +1,125 @@
+''' <summary>
+''' Jobs 18, 19 and 20: connection, upload and run, the device read back through its stand-in.
+''' </summary>
+Public Class DeviceTests
+
+    <Fact>
+    Public Sub ALockedDeviceShowsItsLockMessageAndStaysOffline()
+        Dim Texte As New List(Of String)
+        Prepare(1, "English.kwl")
+        For Each Code In {0, 1}
+            WaverAD_SetFirmwareCode(Code)
+            Start()
+            AnswerNext(Message(Texte))
+            Assert.Equal("Hardware offline", Ui(Function() Main.L_HWStatus.Text))
+            Assert.False(Ui(Function() Main.MenuUpload.Enabled))
+        Next
+        WaverAD_SetFirmwareCode(1)
+        Assert.Equal({"System is master-locked. Please get in contact with Fabrikam support.", "End of trial period. Please purchase an unlock code to continue."}, Texte)
+    End Sub
+
+    <Fact>
+    Public Sub AnUnlockedDeviceGetsEverySettingAndUserControlAndIsReady()
+        EnsureStarted()
+        Drive(Sub() Main.MenuAddControl.PerformClick(), Sub(f)
+                                                            Forms.AddControl.T_AByte.Value = 33
+                                                            Forms.AddControl.T_StdDat.Value = 99
+                                                            Forms.AddControl.B_Add.PerformClick()
+                                                            f.Close()
+                                                        End Sub)
+        WaverAD_SetFirmwareCode(2)
+        Try
+            ' The device vanishes: the program goes offline, then finds it again.
+            FT_Close(FTD2XX.FT_Handle)
+            WaitFor(Function() Not HWda)
+            Assert.Equal("Hardware offline", Ui(Function() Main.L_HWStatus.Text))
+            Ui(Sub() Main.DrehFreq.Value = 77)
+            WaitFor(Function() Main.L_HWStatus.Text = "Hardware ready")
+        Finally
+            WaverAD_SetFirmwareCode(1)
+        End Try
+        Assert.Equal(77, WaverAD_Register(9))
+        Assert.Equal(Ui(Function() CInt(ParamSR)), WaverAD_Register(1))
+        Assert.Equal(Ui(Function() 62 - Main.TrackOff.Value), WaverAD_Register(11))
+        Assert.Equal(Ui(Function() Main.DrehAmp.Maximum - Main.DrehAmp.Value), WaverAD_Register(10))
+        Assert.Equal(33, WaverAD_UserData(1))
+        Assert.Equal(99, WaverAD_UserData(0))
+        Assert.True(Ui(Function() Main.MenuUpload.Enabled))
+    End Sub
+
+    <Fact>
+    Public Sub UploadSendsThePagesThatNeedItAndEnablesRun()
+        EnsureReady()
+        Drive(Sub() Main.MenuProjectNew.PerformClick())
+        LoadWave(RampCsv("upload.csv"))
+        SelectPage(1)
+        LoadWave(RampCsv("upload.csv"))
+        Drive(Sub() Main.MenuUpload.PerformClick())
+        For Each i In {0, 1, 2, 511, 16383}
+            ' Two bytes a sample, interface 0 first.
+            Assert.Equal(If(i Mod 2 = 0, (i \ 2) Mod 256, 255 - (i \ 2) Mod 256), WaverAD_PageByte(0, i))
+            Assert.Equal(WaverAD_PageByte(0, i), WaverAD_PageByte(1, i))
+        Next
+        Assert.Equal(128, WaverAD_PageByte(7, 3))
+        Assert.True(Ui(Function() Main.MenuRun.Enabled))
+        Assert.False(Ui(Function() Main.MenuUpload.Enabled))
+        ' Only the cleared page goes again, as a clear command.
+        Drive(Sub() Main.MenuClearPage.PerformClick())
+        Drive(Sub() Main.MenuUpload.PerformClick())
+        Assert.Equal(128, WaverAD_PageByte(1, 3))
+        Assert.Equal(3, WaverAD_PageByte(0, 6))
+        Assert.Equal(1 << 4, WaverAD_Register(6))
+    End Sub
+
+    <Fact>
+    Public Sub RunPauseAndStopFollowTheDevicesRunStatus()
+        EnsureReady()
+        Ui(Sub()
+               Main.R_Continuous.Checked = True
+               Main.R_Manuell.Checked = True
+               Main.MenuRun.Enabled = True
+           End Sub)
+        Drive(Sub() Main.MenuRun.PerformClick())
+        Threading.Thread.Sleep(300)
+        Assert.Equal("Executing...", Ui(Function() Main.L_Status.Text))
+        Assert.True(Ui(Function() Main.MenuStop.Enabled AndAlso Main.MenuPause.Enabled AndAlso Not Main.MenuRun.Enabled AndAlso Not Main.MenuLoadWave.Enabled))
+        Drive(Sub() Main.MenuPause.PerformClick())
+        Assert.Equal("No operation", Ui(Function() Main.L_Status.Text))
+        Assert.True(Ui(Function() Main.MenuRun.Enabled AndAlso Not Main.MenuPause.Enabled))
+        ' An external trigger keeps the device waiting until Stop.
+        Ui(Sub() Main.R_Extern.Checked = True)
+        Drive(Sub() Main.MenuRun.PerformClick())
+        Threading.Thread.Sleep(300)
+        Assert.Equal("Waiting on trigger", Ui(Function() Main.L_Status.Text))
+        Drive(Sub() Main.MenuStop.PerformClick())
+        Assert.Equal("No operation", Ui(Function() Main.L_Status.Text))
+        Assert.True(Ui(Function() Main.MenuRun.Enabled AndAlso Main.MenuLoadWave.Enabled AndAlso Not Main.MenuStop.Enabled))
+        Ui(Sub() Main.R_Manuell.Checked = True)
+    End Sub
+
+    <Fact>
+    Public Sub StepSingleAndRewindMoveThePlayPositionThatIsReadBack()
+        EnsureReady()
+        Ui(Sub()
+               Main.R_Manuell.Checked = True
+               Main.R_Step.Checked = True
+               Main.MenuRun.Enabled = True
+           End Sub)
+        Drive(Sub() Main.MenuRewind.PerformClick())
+        Drive(Sub() Main.MenuRun.PerformClick())
+        Drive(Sub() Main.MenuRun.PerformClick())
+        Assert.Equal(2, Ui(Function() ActAddress))
+        Assert.True(Ui(Function() Main.MenuRun.Enabled AndAlso Main.MenuRewind.Enabled))
+        ' Single plays the page through at once; the status poll finds the device idle at its end.
+        Ui(Sub() Main.R_Single.Checked = True)
+        Drive(Sub() Main.MenuRun.PerformClick())
+        WaitFor(Function() Not Main.Timer_RunStatus.Enabled)
+        Assert.Equal(8191, Ui(Function() ActAddress))
+        Assert.Equal("No operation", Ui(Function() Main.L_Status.Text))
+        Assert.True(Ui(Function() Main.MenuRewind.Enabled))
+        Drive(Sub() Main.MenuRewind.PerformClick())
+        Assert.Equal(0, Ui(Function() ActAddress))
+        Assert.False(Ui(Function() Main.MenuRewind.Enabled))
+        Ui(Sub() Main.R_Continuous.Checked = True)
+    End Sub
+End Class
