@@ -291,6 +291,9 @@ Public Class AddControl
     End Sub
 
     Private Sub DataGridView_SelectionChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles DataGridView.SelectionChanged
+        ' Mono raises this event inside Rows.Add, before the new row has its values and before
+        ' RowsAdded has given it a ComboBox entry; the row is tidied on a later change.
+        If lastrow >= ComboBox.Items.Count Then Exit Sub
         If DataGridView.RowCount > 1 And lastrow < DataGridView.RowCount - 1 Then
             ' An untouched cell holds Nothing, which VB compares equal to "", so a row never typed
             ' into counts as empty and is dropped together with its ComboBox entry.

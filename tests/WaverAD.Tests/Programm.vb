@@ -98,6 +98,13 @@ Friend Module Programm
     ''' </summary>
     Public Sub Quit()
         If Running() Then
+            ' A test that failed may have left dialogs open: they are cancelled first.
+            For Versuch = 1 To 10
+                Dim Offen As Form = TopDialog()
+                If Offen Is Nothing Then Exit For
+                Marshaller.BeginInvoke(Sub() Offen.DialogResult = DialogResult.Cancel)
+                Thread.Sleep(300)
+            Next
             Marshaller.BeginInvoke(Sub() Main.MenuExit.PerformClick())
             If Not Ended.Wait(20000) Then Throw New TimeoutException("the program did not end")
         End If
@@ -130,7 +137,7 @@ Friend Module Programm
     ''' default firmware code) answered. A running session is kept.
     ''' </summary>
     Public Sub EnsureStarted()
-        If Running() AndAlso Not Ui(Function() Main.L_HWStatus.Text = Text_HardwareReady) Then Exit Sub
+        If Running() AndAlso TopDialog() Is Nothing AndAlso Not Ui(Function() Main.L_HWStatus.Text = Text_HardwareReady) Then Exit Sub
         Prepare(1, "English.kwl")
         Start()
         AnswerNext(AddressOf Confirm)
@@ -142,7 +149,7 @@ Friend Module Programm
     ''' is set up in full and reports "Hardware ready".
     ''' </summary>
     Public Sub EnsureReady()
-        If Running() AndAlso Ui(Function() Main.L_HWStatus.Text = Text_HardwareReady) Then Exit Sub
+        If Running() AndAlso TopDialog() Is Nothing AndAlso Ui(Function() Main.L_HWStatus.Text = Text_HardwareReady) Then Exit Sub
         Prepare(1, "English.kwl")
         WaverAD_SetFirmwareCode(2)
         Try
@@ -180,10 +187,28 @@ Friend Module Programm
         Return String.Join(", ", Ui(Function() Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible).Select(Function(f) f.GetType().Name & " " & f.Text & " " & CStr(f.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(f))).ToArray()))
     End Function
 
+    Private ReadOnly Gesehen As New Dictionary(Of Form, Integer)
+    Private Zaehler As Integer
+
+    ' The topmost modal window: the one that was seen open last.
+    Private Function TopDialog() As Form
+        Return Ui(Function()
+                      Dim Offen = Application.OpenForms.Cast(Of Form).Where(Function(f) f.Visible AndAlso f.Modal).ToList()
+                      For Each f In Gesehen.Keys.Where(Function(g) Not Offen.Contains(g)).ToList()
+                          Gesehen.Remove(f)
+                      Next
+                      For Each f In Offen.Where(Function(g) Not Gesehen.ContainsKey(g))
+                          Zaehler += 1
+                          Gesehen(f) = Zaehler
+                      Next
+                      Return Offen.OrderBy(Function(f) Gesehen(f)).LastOrDefault()
+                  End Function)
+    End Function
+
     Private Function WaitForDialog(ByVal Halt As ManualResetEventSlim, Optional ByVal Timeout As Integer = 30000) As Form
         Dim Bis As Date = Now.AddMilliseconds(Timeout)
         Do
-            Dim Gefunden As Form = Ui(Function() Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(f) f.Visible AndAlso f.Modal))
+            Dim Gefunden As Form = TopDialog()
             If Gefunden IsNot Nothing Then Return Gefunden
             If Halt IsNot Nothing AndAlso Halt.IsSet Then Throw New Exception("no dialog opened")
             If Now > Bis Then Throw New TimeoutException("no dialog opened")
@@ -205,16 +230,30 @@ Friend Module Programm
         Loop
     End Sub
 
-    ' Answers the dialog on the program's thread, then waits until it has closed.
+    Private AnswerFehler As Exception
+
+    ' Answers the dialog on the program's thread, then waits until it has closed or has opened a
+    ' dialog of its own, which the next answer takes.
     Private Sub Answer(ByVal Dialog As Form, ByVal Antwort As Action(Of Form))
         ' A dialog fills itself once shown (a file dialog its folder list): it settles first.
         Thread.Sleep(300)
-        Ui(Sub() Antwort(Dialog))
+        Marshaller.BeginInvoke(Sub()
+                                   Try
+                                       Antwort(Dialog)
+                                   Catch ex As Exception
+                                       AnswerFehler = ex
+                                   End Try
+                               End Sub)
         Dim Bis As Date = Now.AddSeconds(20)
-        Do While Ui(Function() Dialog.Visible AndAlso Dialog.Modal)
+        Do While TopDialog() Is Dialog
             If Now > Bis Then Throw New TimeoutException("dialog stayed open: " & OpenDialogs())
             Thread.Sleep(20)
         Loop
+        If AnswerFehler IsNot Nothing Then
+            Dim ex As Exception = AnswerFehler
+            AnswerFehler = Nothing
+            Throw New Exception("answer failed", ex)
+        End If
     End Sub
 
     ' ---- Answers
