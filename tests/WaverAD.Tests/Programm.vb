@@ -32,7 +32,10 @@ Friend Module Programm
                                   Marshaller.CreateControl()
                                   bereit.Set()
                                   Do
-                                      StartRequest.WaitOne()
+                                      ' Between two starts the thread still answers Ui.
+                                      Do Until StartRequest.WaitOne(20)
+                                          Application.DoEvents()
+                                      Loop
                                       Try
                                           Call New Global.WaverAD.My.MyApplication().Run(New String() {})
                                       Catch ex As Exception
