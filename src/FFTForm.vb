@@ -428,7 +428,7 @@ Public Class FFTForm
 
     Private Sub MakeScale() 'Make new Scales for each Change of Size (X and Yscale)
         Dim g As Graphics = Graphics.FromImage(FFTscreen)
-        Dim X As Double, Y As Double, Range As Double, i As Integer, Index As Integer, ActVal As Double, ssYDelta As Double
+        Dim X As Double, Y As Double, LogWert As Double, i As Integer, Index As Integer, ActVal As Double, ssYDelta As Double
         Dim YHalbe As Double, YLinien As Double, actY As Integer, ssXDelta As Double, ActXVal As Double, ActX As Integer
         ' Log X axes map index 1 to the left margin and index AnzFFT to the right edge.
         xlog = Math.Log10(AnzFFT)
@@ -509,8 +509,8 @@ Public Class FFTForm
             i = 0
             Do Until ActX > ANZYRANDOB + AnzWidth
                 g.DrawLine(Pens.Gray, ActX, FFTAnzeige.Height, ActX, Index)
-                Range = Math.Log10(ActVal) : Y = Math.Floor(Range)
-                If Range = Y Then
+                LogWert = Math.Log10(ActVal) : Y = Math.Floor(LogWert)
+                If LogWert = Y Then
                     ReDim Preserve XLbl(i + 1)
                     XLbl(i) = New Label : XLbl(i).Text = ScaleLabel(ActVal, 0)
                     XLbl(i).Width = 86 : XLbl(i).Height = 20

@@ -273,7 +273,7 @@ Partial Public Class MainForm
         Dim ctrlStartValues() As Byte
 
         With OpenFileDialog1
-            .Filter = Text_ProjectFiles & " (*.alvedor)|*.alvedor"
+            .Filter = Text_ProjectFiles & " (*.kwp)|*.kwp"
             .FilterIndex = 1
             .InitialDirectory = OpStrings(2)
             .Title = Text_OpenProject
@@ -307,11 +307,11 @@ Partial Public Class MainForm
                 zeile = sr.ReadLine
                 PageIdx = InStr(zeile, ".", CompareMethod.Binary)
                 startnr = InStr(zeile, ":", CompareMethod.Binary)
-                ' The first line must read "<major>.<minor>:ALVEDOR-WaverAD Project File". InStr
+                ' The first line must read "<major>.<minor>:KWP-WaverAD Project File". InStr
                 ' is 1-based and returns 0 when nothing is found, so both separators must exist
-                ' after the first character. Example: "1.3:ALVEDOR-WaverAD Project File" gives dot
+                ' after the first character. Example: "1.3:KWP-WaverAD Project File" gives dot
                 ' position 2, colon 4, version 1 and subversion 3.
-                If PageIdx > 1 And startnr > 1 And Mid(zeile, startnr + 1) = "ALVEDOR-WaverAD Project File" Then
+                If PageIdx > 1 And startnr > 1 And Mid(zeile, startnr + 1) = "KWP-WaverAD Project File" Then
                     versions = Val(Mid(zeile, 1, PageIdx - 1))
                     subver = Val(Mid(zeile, PageIdx + 1, startnr - PageIdx - 1))
                 Else

@@ -130,7 +130,7 @@ Partial Public Class MainForm
                             Wavefreq += 1
                         End While
                     End If
-                ElseIf Mid(WaveformPfad, Len(WaveformPfad) - 3).ToLower = ".ixsaza" Then
+                ElseIf Mid(WaveformPfad, Len(WaveformPfad) - 6).ToLower = ".ixsaza" Then
                     htlpstr1 = WaveStream.ReadLine
                     kommapos = InStr(htlpstr1, ".")
                     dppos = InStr(htlpstr1, ":")
@@ -349,7 +349,7 @@ Partial Public Class MainForm
                                 End If
                             End If
                         Next
-                    ElseIf Mid(WaveformPfad, Len(WaveformPfad) - 3).ToLower = ".ixsaza" Then
+                    ElseIf Mid(WaveformPfad, Len(WaveformPfad) - 6).ToLower = ".ixsaza" Then
                         ' The loader splits this header at the dot and the colon and refuses a
                         ' major version above 1.
                         writer.WriteLine("1.0:IXSAZA-WaverAD WaveForm File")

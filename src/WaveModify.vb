@@ -1190,7 +1190,7 @@ Public Class WaveModify
                     For i = i To 8191
                         LoadWerte(i) = 128
                     Next
-                ElseIf Mid(Myfile, Len(Myfile) - 3).ToLower = ".ixsaza" Then
+                ElseIf Mid(Myfile, Len(Myfile) - 6).ToLower = ".ixsaza" Then
                     'Read Header
                     message = InputFile.ReadLine
                     PosKomma = InStr(message, ".")
@@ -1318,7 +1318,7 @@ Public Class WaveModify
                     Else
                         RswNr = False
                     End If
-                ElseIf Mid(Myfile, Len(Myfile) - 3).ToLower = ".ixsaza" Then
+                ElseIf Mid(Myfile, Len(Myfile) - 6).ToLower = ".ixsaza" Then
                     'Read Header
                     message = InputFile.ReadLine
                     PosKomma = InStr(message, ".")

@@ -11,7 +11,7 @@ Public Class DeviceTests
             WaverAD_SetFirmwareCode(Code)
             Start()
             AnswerNext(Message(Texte))
-            Assert.Equal("Hardware offline", Ui(Function() Main.L_HWStatus.Text))
+            WaitFor(Function() Main.L_HWStatus.Text = "Hardware offline")
             Assert.False(Ui(Function() Main.MenuUpload.Enabled))
         Next
         WaverAD_SetFirmwareCode(1)

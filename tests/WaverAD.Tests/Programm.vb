@@ -214,7 +214,7 @@ Friend Module Programm
             Dim Gefunden As Form = TopDialog()
             If Gefunden IsNot Nothing Then Return Gefunden
             If Halt IsNot Nothing AndAlso Halt.IsSet Then Throw New Exception("no dialog opened")
-            If Now > Bis Then Throw New TimeoutException("no dialog opened")
+            If Now > Bis Then Throw New TimeoutException("no dialog opened; status: " & Ui(Function() If(Running(), Main.L_HWStatus.Text, "ended")))
             Thread.Sleep(50)
         Loop
     End Function
@@ -228,7 +228,7 @@ Friend Module Programm
     Public Sub WaitFor(ByVal Bedingung As Func(Of Boolean), Optional ByVal Sekunden As Integer = 10)
         Dim Bis As Date = Now.AddSeconds(Sekunden)
         Do Until Ui(Bedingung)
-            If Now > Bis Then Throw New TimeoutException()
+            If Now > Bis Then Throw New TimeoutException("waited in vain; open: " & OpenDialogs())
             Thread.Sleep(50)
         Loop
     End Sub
@@ -337,4 +337,29 @@ Friend Module Geraet
     Declare Function WaverAD_UserData Lib "FTD2XX.DLL" (ByVal Back As Integer) As Integer
     ' The D2XX call itself: the device is gone for the program, as when it is unplugged.
     Declare Function FT_Close Lib "FTD2XX.DLL" (ByVal Handle As IntPtr) As Integer
+End Module
+
+''' <summary>Inputs on the main window that several test classes use.</summary>
+Friend Module Eingaben
+    ' A right click on the display sets where the context menu acts (upper half: interface 0).
+    Public Sub RightClickDisplay(ByVal X As Integer, ByVal Oben As Boolean)
+        Ui(Sub()
+               Mouse(Main.Anzeige, "MouseClick", MouseButtons.Right, X, If(Oben, 5, Main.Anzeige.Height - 5))
+               Main.AnzeigeMenu.Close()
+           End Sub)
+    End Sub
+
+    ' Dragging a track bar raises Scroll; setting its value does not.
+    Public Sub Scroll(ByVal Regler As TrackBar, ByVal Wert As Integer)
+        Regler.Value = Wert
+        GetType(TrackBar).GetMethod("OnScroll", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Regler, New Object() {EventArgs.Empty})
+    End Sub
+
+    Public Function PageData(ByVal Seite As Integer, ByVal Schnittstelle As Integer) As Byte()
+        Return Ui(Function() Enumerable.Range(0, 8192).Select(Function(i) DataSet(Seite, Schnittstelle, i)).ToArray())
+    End Function
+
+    Public Sub NewProject()
+        Drive(Sub() Main.MenuProjectNew.PerformClick())
+    End Sub
 End Module
