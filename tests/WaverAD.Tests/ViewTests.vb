@@ -85,17 +85,18 @@ Public Class ViewTests
         LoadWave(RampCsv("ramp.csv"))
         Ui(Sub()
                Main.C_FreqSelect.SelectedIndex = 0
-               Main.DrehFreq.Value = 1
-               Main.DrehFreq.Value = 0
+               Main.DrehFreq.Value = 47
+               Main.DrehFreq.Value = 46
            End Sub)
-        Assert.Equal({"2.000", "MHz"}, Ui(Function() {Main.T_Freq.Text, Main.L_Funit.Text}))
-        Assert.Equal({4, 0, 0}, {WaverAD_Register(8), WaverAD_Register(7), WaverAD_Register(9)})
+        ' The knob's lowest position, 46: 2 MHz * (46 + 4) / 4 and / 16000.
+        Assert.Equal({"25.000", "MHz"}, Ui(Function() {Main.T_Freq.Text, Main.L_Funit.Text}))
+        Assert.Equal({4, 0, 46}, {WaverAD_Register(8), WaverAD_Register(7), WaverAD_Register(9)})
         Ui(Sub()
                Main.C_FreqSelect.SelectedIndex = 11
-               Main.DrehFreq.Value = 1
-               Main.DrehFreq.Value = 0
+               Main.DrehFreq.Value = 47
+               Main.DrehFreq.Value = 46
            End Sub)
-        Assert.Equal({"0.500", "kHz"}, Ui(Function() {Main.T_Freq.Text, Main.L_Funit.Text}))
+        Assert.Equal({"6.250", "kHz"}, Ui(Function() {Main.T_Freq.Text, Main.L_Funit.Text}))
         Assert.Equal({125, 112}, {WaverAD_Register(8), WaverAD_Register(7)})
         ' Offset at its top and amplitude at full scale: the voltage boxes of the 0..255 ramp.
         Ui(Sub()
