@@ -16,17 +16,20 @@ Public Class DeviceTests
         Next
         WaverAD_SetFirmwareCode(1)
         Assert.Equal({"System is master-locked. Please get in contact with Fabrikam support.", "End of trial period. Please purchase an unlock code to continue."}, Texte)
+        ' The device stays open: a loaded page still goes up, and runs and stops.
+        LoadWave(RampCsv("locked.csv"))
+        Drive(Sub() Main.MenuUpload.PerformClick())
+        Assert.Equal({0, 255, 7}, {WaverAD_PageByte(0, 0), WaverAD_PageByte(0, 1), WaverAD_PageByte(0, 14)})
+        Drive(Sub() Main.MenuRun.PerformClick())
+        Assert.Equal("Executing...", Ui(Function() Main.L_Status.Text))
+        Drive(Sub() Main.MenuStop.PerformClick())
+        Assert.Equal("No operation", Ui(Function() Main.L_Status.Text))
     End Sub
 
     <Fact>
     Public Sub AnUnlockedDeviceGetsEverySettingAndUserControlAndIsReady()
         EnsureStarted()
-        Drive(Sub() Main.MenuAddControl.PerformClick(), Sub(f)
-                                                            Forms.AddControl.T_AByte.Value = 33
-                                                            Forms.AddControl.T_StdDat.Value = 99
-                                                            Forms.AddControl.B_Add.PerformClick()
-                                                            f.Close()
-                                                        End Sub)
+        Add(0, 33, Sub(A) A.T_StdDat.Value = 99)
         WaverAD_SetFirmwareCode(2)
         Try
             ' The device vanishes: the program goes offline, then finds it again.

@@ -359,6 +359,18 @@ Friend Module Eingaben
         Return Ui(Function() Enumerable.Range(0, 8192).Select(Function(i) DataSet(Seite, Schnittstelle, i)).ToArray())
     End Function
 
+    ' Adds a control of the given type through the Add Control dialog, which then closes.
+    Public Sub Add(ByVal Typ As Integer, ByVal AByte As Integer, ByVal Fuellen As Action(Of AddControl))
+        Drive(Sub() Main.MenuAddControl.PerformClick(), Sub(f)
+                                                            Dim A As AddControl = Forms.AddControl
+                                                            A.C_ControlSelect.SelectedIndex = Typ
+                                                            A.T_AByte.Value = AByte
+                                                            Fuellen(A)
+                                                            A.B_Add.PerformClick()
+                                                            f.Close()
+                                                        End Sub)
+    End Sub
+
     Public Sub NewProject()
         Drive(Sub() Main.MenuProjectNew.PerformClick())
     End Sub

@@ -4,18 +4,6 @@
 ''' </summary>
 Public Class UserControlTests
 
-    ' Adds a control of the given type through the Add Control dialog, which then closes.
-    Private Sub Add(ByVal Typ As Integer, ByVal AByte As Integer, ByVal Fuellen As Action(Of AddControl))
-        Drive(Sub() Main.MenuAddControl.PerformClick(), Sub(f)
-                                                            Dim A As AddControl = Forms.AddControl
-                                                            A.C_ControlSelect.SelectedIndex = Typ
-                                                            A.T_AByte.Value = AByte
-                                                            Fuellen(A)
-                                                            A.B_Add.PerformClick()
-                                                            f.Close()
-                                                        End Sub)
-    End Sub
-
     ' The last two command-12 bytes the device received: address, then value.
     Private Function Sent() As Integer()
         Return {WaverAD_UserData(1), WaverAD_UserData(0)}
