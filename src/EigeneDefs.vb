@@ -249,19 +249,21 @@ Module EigeneDefs
     ''' Builds the seven controls of slot i, named by type prefix and slot index, and puts the
     ''' group box with the caption at (X, Y) on User_Console. Only the slot's own control, its value
     ''' box and unit label are shown in it; the handlers are wired once the start values are set.
+    ''' The data range goes to CtrlD for every type, as the project file stores it from there.
     ''' </summary>
-    Private Sub MakeUserSlot(ByVal i As Integer, ByVal Typ As Byte, ByVal AByte As Byte, ByVal X As Integer, ByVal Y As Integer, ByVal Caption As String, ByVal ButVal As Byte, ByVal MaxDVal As Double, ByVal MinDVal As Double, ByVal Unit As String)
+    Private Sub MakeUserSlot(ByVal i As Integer, ByVal Typ As Byte, ByVal AByte As Byte, ByVal X As Integer, ByVal Y As Integer, ByVal Caption As String, ByVal ButVal As Byte, ByVal MaxDVal As Double, ByVal MinDVal As Double, ByVal MaxDat As Byte, ByVal MinDat As Byte, ByVal Unit As String)
         UserCtrl(i).Typ = Typ
         UserCtrl(i).AByte = AByte
         UserCtrl(i).ButVal = ButVal
         UserCtrl(i).MaxDVal = MaxDVal
         UserCtrl(i).MinDVal = MinDVal
         GBox(i) = New GroupBox With {.Name = "GB" & i, .Text = Caption, .Left = X, .Top = Y, .Width = 140, .Height = 150}
-        CtrlD(i) = New TurnKnob With {.Name = "DR" & i, .Left = 30, .Top = 15, .Width = 80, .Height = 80, .Visible = (Typ = 0)}
+        CtrlD(i) = New TurnKnob With {.Name = "DR" & i, .Left = 30, .Top = 15, .Width = 80, .Height = 80, .Minimum = MinDat, .Maximum = MaxDat, .Visible = (Typ = 0)}
         CtrlT(i) = New TrackBar With {.Name = "TR" & i, .Left = 10, .Top = 30, .Width = 120, .Visible = (Typ = 1)}
         CtrlC(i) = New ComboBox With {.Name = "CB" & i, .Left = 10, .Top = 50, .Width = 120, .DropDownStyle = ComboBoxStyle.DropDownList, .Visible = (Typ = 2)}
         CtrlB(i) = New Button With {.Name = "BT" & i, .Text = Caption, .Left = 20, .Top = 45, .Width = 100, .Height = 40, .Visible = (Typ = 3)}
-        Txt(i) = New TextBox With {.Name = "TX" & i, .Left = 25, .Top = 105, .Width = 65, .ReadOnly = True, .Visible = (Typ < 2)}
+        Txt(i) = New TextBox With {.Name = "TX" & i, .Left = 25, .Top = 105, .Width = 65, .ReadOnly = True, .Visible = (Typ < 2),
+                                   .Text = AnzValFromDatVal(MinDat, MaxDat, MinDVal, MaxDVal, ButVal).ToString("F3")}
         Lbl(i) = New Label With {.Name = "LB" & i, .Text = Unit, .Left = 92, .Top = 108, .AutoSize = True, .Visible = (Typ < 2)}
         GBox(i).Controls.AddRange(New Control() {CtrlD(i), CtrlT(i), CtrlC(i), CtrlB(i), Txt(i), Lbl(i)})
         User_Console.Controls.Add(GBox(i))
@@ -269,29 +271,22 @@ Module EigeneDefs
     End Sub
 
     Public Sub MakeTurnKnob(ByVal i As Integer, ByVal AByte As Byte, ByVal X As Integer, ByVal Y As Integer, ByVal Caption As String, ByVal MaxDVal As Double, ByVal MinDVal As Double, ByVal MaxDat As Byte, ByVal MinDat As Byte, ByVal StartVal As Byte, ByVal Unit As String)
-        MakeUserSlot(i, 0, AByte, X, Y, Caption, StartVal, MaxDVal, MinDVal, Unit)
-        CtrlD(i).Minimum = MinDat
-        CtrlD(i).Maximum = MaxDat
+        MakeUserSlot(i, 0, AByte, X, Y, Caption, StartVal, MaxDVal, MinDVal, MaxDat, MinDat, Unit)
         CtrlD(i).Value = StartVal
-        Txt(i).Text = AnzValFromDatVal(MinDat, MaxDat, MinDVal, MaxDVal, StartVal).ToString("F3")
         AddHandler CtrlD(i).KnobValueChanged, AddressOf User_Console.UserDreh
     End Sub
 
     Public Sub MakeTrackBar(ByVal i As Integer, ByVal AByte As Byte, ByVal X As Integer, ByVal Y As Integer, ByVal Caption As String, ByVal MaxDVal As Double, ByVal MinDVal As Double, ByVal MaxDat As Byte, ByVal MinDat As Byte, ByVal StartVal As Byte, ByVal Unit As String)
-        MakeUserSlot(i, 1, AByte, X, Y, Caption, StartVal, MaxDVal, MinDVal, Unit)
-        ' The project file stores the data range from CtrlD for every type.
-        CtrlD(i).Minimum = MinDat
-        CtrlD(i).Maximum = MaxDat
+        MakeUserSlot(i, 1, AByte, X, Y, Caption, StartVal, MaxDVal, MinDVal, MaxDat, MinDat, Unit)
         CtrlT(i).Minimum = MinDat
         CtrlT(i).Maximum = MaxDat
         CtrlT(i).TickFrequency = (CInt(MaxDat) - MinDat) / 10
         CtrlT(i).Value = StartVal
-        Txt(i).Text = AnzValFromDatVal(MinDat, MaxDat, MinDVal, MaxDVal, StartVal).ToString("F3")
         AddHandler CtrlT(i).ValueChanged, AddressOf User_Console.UserTrack
     End Sub
 
     Public Sub MakeComboBox(ByVal i As Integer, ByVal AByte As Byte, ByVal X As Integer, ByVal Y As Integer, ByVal Caption As String, ByVal Texte() As String, ByVal Codes() As Byte)
-        MakeUserSlot(i, 2, AByte, X, Y, Caption, 0, 0, 0, "")
+        MakeUserSlot(i, 2, AByte, X, Y, Caption, 0, 0, 0, 255, 0, "")
         UserCtrl(i).Werte = Codes
         CtrlC(i).Items.AddRange(Texte)
         ' An entry is always selected, so the HW init finds a code to send.
@@ -300,7 +295,7 @@ Module EigeneDefs
     End Sub
 
     Public Sub MakePushButton(ByVal i As Integer, ByVal AByte As Byte, ByVal X As Integer, ByVal Y As Integer, ByVal Caption As String, ByVal ButVal As Byte)
-        MakeUserSlot(i, 3, AByte, X, Y, Caption, ButVal, 0, 0, "")
+        MakeUserSlot(i, 3, AByte, X, Y, Caption, ButVal, 0, 0, 255, 0, "")
         AddHandler CtrlB(i).Click, AddressOf User_Console.UserButt
     End Sub
 #End Region
