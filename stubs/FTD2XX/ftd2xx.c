@@ -73,7 +73,8 @@ static void execute(unsigned char cmd, unsigned char par)
     case 0x59:
         if (par == 0xA6) {
             push((unsigned char)firmware_code);
-            for (i = 0; i < 15; i++)
+            /* a lock code (0 or 1) comes alone: the program reads no more after it */
+            for (i = 0; firmware_code > 1 && i < 15; i++)
                 push((unsigned char)i);
         }
         break;

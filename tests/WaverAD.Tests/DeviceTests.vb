@@ -24,6 +24,16 @@ Public Class DeviceTests
         Assert.Equal("Executing...", Ui(Function() Main.L_Status.Text))
         Drive(Sub() Main.MenuStop.PerformClick())
         Assert.Equal("No operation", Ui(Function() Main.L_Status.Text))
+        ' The lock leaves nothing behind in the read queue: a Single run on page 2 reads back its end.
+        SelectPage(1)
+        LoadWave(RampCsv("locked.csv"))
+        Drive(Sub() Main.MenuUpload.PerformClick())
+        Ui(Sub() Main.R_Single.Checked = True)
+        Drive(Sub() Main.MenuRun.PerformClick())
+        WaitFor(Function() Not Main.Timer_RunStatus.Enabled)
+        Assert.Equal(8191, Ui(Function() ActAddress))
+        Assert.True(Ui(Function() Page(1).Checked))
+        Ui(Sub() Main.R_Continuous.Checked = True)
     End Sub
 
     <Fact>
@@ -107,6 +117,7 @@ Public Class DeviceTests
                Main.R_Manuell.Checked = True
                Main.R_Step.Checked = True
                Main.MenuRun.Enabled = True
+               Main.MenuRewind.Enabled = True
            End Sub)
         Drive(Sub() Main.MenuRewind.PerformClick())
         Drive(Sub() Main.MenuRun.PerformClick())
