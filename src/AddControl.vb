@@ -334,7 +334,7 @@ Public Class AddControl
         ' RowCount < 2 means only the placeholder row exists, so the list has no entry.
         If C_ControlSelect.SelectedIndex = 2 And DataGridView.RowCount < 2 Then         'ControlTyp DropDown, aber keine Listeninhalt eingetragen ->Fehler
             MsgBox(Text_ErrorEmptyList, MsgBoxStyle.Critical + MsgBoxStyle.OkCancel, Text_Warning)
-        ElseIf AnzCtrl = 256 Then                                                       'zu viele Controls
+        ElseIf AnzCtrl = 255 Then                                                       'zu viele Controls
             MsgBox(Text_ErrorMaxControls, MsgBoxStyle.Critical + MsgBoxStyle.OkCancel, Text_Warning)
         Else                                                                            'alles okay, neukonstruktion
             ' Every control after the first widens the console by one 150-pixel column; the x

@@ -70,7 +70,7 @@ Public Class UserControlTests
     End Sub
 
     <Fact>
-    Public Sub ControlFilesLoadBackIntoTheDialogAndAnEmptyListIsRefused()
+    Public Sub ControlFilesLoadBackIntoTheDialogAndAnEmptyListOrTooManyControlsAreRefused()
         EnsureStarted()
         Dim Knopf As String = WorkFile("knob.kwc"), Liste As String = WorkFile("list.kwc")
         Dim Texte As New List(Of String)
@@ -120,6 +120,21 @@ Public Class UserControlTests
               Sub(f) f.Close())
         Assert.Equal({"List is empty"}, Texte)
         Assert.Equal(Anzahl, Ui(Function() CInt(AnzCtrl)))
+        ' A project of 255 controls, the most a Byte counts: one more Add is refused.
+        Dim Projekt As String = WorkFile("full.kwp")
+        NewProject()
+        Add(0, 22, Sub(A)
+                   End Sub)
+        Drive(Sub() Main.MenuProjectSave.PerformClick(), FileName(Function() Main.SaveFileDialog1, Projekt))
+        Dim Zeilen() As String = IO.File.ReadAllLines(Projekt)
+        Dim Block = Zeilen.Skip(Zeilen.Length - 4)
+        IO.File.WriteAllLines(Projekt, Zeilen.Take(Zeilen.Length - 5).Concat({"<CONTROLS>255"}).Concat(Enumerable.Repeat(Block, 255).SelectMany(Function(b) b)))
+        Drive(Sub() Main.MenuProjectLoad.PerformClick(), FileName(Function() Main.OpenFileDialog1, Projekt))
+        Dim Breite As Integer = Ui(Function() Forms.User_Console.Width)
+        Drive(Sub() Main.MenuAddControl.PerformClick(), Click(Function(f) Forms.AddControl.B_Add), Message(Texte), Sub(f) f.Close())
+        Assert.Equal("Maximum number of controls reached", Texte.Last())
+        Assert.Equal({255, Breite}, Ui(Function() {CInt(AnzCtrl), Forms.User_Console.Width}))
+        NewProject()
     End Sub
 
     <Fact>
