@@ -840,7 +840,7 @@ Public Class WaveModify
             'gültig- Status falsch gesetzt.
 
             For Zeile = 0 To Grid_Modify.RowCount - 1
-                If Grid_Modify.Item(0, Zeile).Style.ForeColor = Color.Red Or Grid_Modify.Item(0, Zeile).Style.ForeColor = Color.Red Then
+                If Grid_Modify.Item(0, Zeile).Style.ForeColor = Color.Red Or Grid_Modify.Item(1, Zeile).Style.ForeColor = Color.Red Then
                     ModValid = False
                 End If
             Next

@@ -48,8 +48,9 @@ Public Class WaveModifyTests
     End Sub
 
     <Fact>
-    Public Sub AFormulaThatDoesNotEvaluateTurnsRedAndTryDrawsNothing()
-        OpenEditor("SM", {"16", "sin("})
+    Public Sub AFormulaThatFailsTheSyntaxCheckTurnsRedAndTryDrawsNothing()
+        ' The syntax check sets r to 1, so this formula is red although it evaluates elsewhere.
+        OpenEditor("SM", {"16", "100/(r-1)"})
         Assert.Equal(Color.Red, Ui(Function() Forms.WaveModify.Grid_Modify.Item(1, 0).Style.ForeColor))
         Ui(Sub() Forms.WaveModify.B_Try.PerformClick())
         Assert.False(Ui(Function() ModValid))
