@@ -220,6 +220,7 @@ Partial Public Class MainForm
         C_Sequenced.Checked = False
         R_Manuell.Checked = True
         TrackOff.Value = 30
+        TrackoffSave = OFFNULLVALNOSLEEP
         ' Setting Value in code does not raise the TrackBar's Scroll event, so the handler is
         ' called directly.
         TrackOff_Scroll(sender, e)
@@ -297,7 +298,6 @@ Partial Public Class MainForm
 
             Try
 
-                DestroyUserControls()
                 sr.BaseStream.Seek(0, IO.SeekOrigin.Begin)
 
                 ' This is a one-character buffer for the raw sample reads; the String converts to
@@ -327,6 +327,7 @@ Partial Public Class MainForm
                     Exit Sub
                 End If
 
+                DestroyUserControls()
                 zeile = sr.ReadLine  ' Datum, TimeStamp
                 zeile = sr.ReadLine  ' Header (Fenstergrösse)
 

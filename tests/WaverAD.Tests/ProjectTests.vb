@@ -93,12 +93,23 @@ Public Class ProjectTests
         Assert.Equal(0, Ui(Function() CInt(AnzCtrl)))
         Assert.False(Ui(Function() Forms.User_Console.Visible))
         Assert.True(Ui(Function() Main.MenuZoomIn.Enabled AndAlso Not Main.MenuZoomOut.Enabled))
+        ' Interface 0 ticked after New brings back the start's offset, not the old project's.
+        Ui(Sub()
+               Main.C_Interface0.Checked = True
+               Scroll(Main.TrackOff, 50)
+           End Sub)
+        NewProject()
+        Ui(Sub() Main.C_Interface0.Checked = True)
+        Assert.Equal(30, Ui(Function() Main.TrackOff.Value))
+        NewProject()
     End Sub
 
     <Fact>
     Public Sub FilesWithAWrongHeaderOrANewerVersionAreRefused()
         EnsureStarted()
         NewProject()
+        Add(0, 40, Sub(A)
+                   End Sub)
         Dim Texte As New List(Of String)
         Dim Datei = Function(Name As String, Kopf As String)
                         Dim Pfad As String = WorkFile(Name)
@@ -114,5 +125,7 @@ Public Class ProjectTests
         Assert.Equal({"File not valid", Neuer, "File not valid", Neuer}, Texte)
         Assert.False(Ui(Function() PageFilled(0)))
         Assert.Equal("Page 1", Ui(Function() PageLabel(0).Text))
+        ' The open project's user control stays on the console.
+        Assert.True(Ui(Function() AnzCtrl = 1 AndAlso GBox(0).Parent Is Forms.User_Console AndAlso Forms.User_Console.Visible))
     End Sub
 End Class
