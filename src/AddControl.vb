@@ -439,6 +439,8 @@ Public Class AddControl
                 T_CText.Text = Filestream.ReadLine
                 T_AByte.Value = Val(Filestream.ReadLine)
                 If C_ControlSelect.SelectedIndex = 0 Or C_ControlSelect.SelectedIndex = 1 Then
+                    ' Max goes to its top first, so that any minimum of the file fits below it.
+                    T_MaxDat.Value = T_MaxDat.Maximum
                     T_MinDat.Value = Val(Filestream.ReadLine)
                     T_MaxDat.Value = Val(Filestream.ReadLine)
                     T_StdDat.Value = Val(Filestream.ReadLine)
@@ -449,6 +451,7 @@ Public Class AddControl
                     Dim TempTxt As String
                     Dim TempCode As String
                     DataGridView.Rows.Clear()
+                    ComboBox.Items.Clear()
                     ' List entries are text and code line pairs up to the end of the file, so the
                     ' list must be the last section; a missing final code line gives a row with an
                     ' empty code.

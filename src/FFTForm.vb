@@ -72,11 +72,14 @@ Public Class FFTForm
     Private Sub FFTForm_Resize(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Resize
         FormResize()
         ' MakeScale needs YLbl, XLbl and the computed values, which exist only after Load. While
-        ' dragging, only the scale is redrawn; the curve returns in ResizeEnd.
-        If FormInitialized = True Then
+        ' dragging, only the scale is redrawn; the curve returns in ResizeEnd. A picture with no
+        ' height left inside its margins (minimised or shrunk) is not drawn.
+        If FormInitialized = True And FFTAnzeige.Height > ANZYRANDTOT Then
+            Dim Alt As Bitmap = FFTscreen
             FFTscreen = New Bitmap(FFTAnzeige.Width, FFTAnzeige.Height)
             MakeScale()
             FFTAnzeige.Image = FFTscreen
+            If Alt IsNot Nothing Then Alt.Dispose()
         End If
     End Sub
 
@@ -174,7 +177,8 @@ Public Class FFTForm
             FFTWert(i) = Math.Sqrt(Erg(i).r ^ 2 + Erg(i).i ^ 2) / j : If i > 0 And FFTWert(i) > FFTmax Then FFTmax = FFTWert(i)
             If FFTWert(i) < FFTmin Then FFTmin = FFTWert(i)
         Next
-        If L_ALinLog.Text = LLOG Then
+        ' With nothing above DC (FFTmax 0) there is no reference, and the values stay as they are.
+        If L_ALinLog.Text = LLOG And FFTmax > 0 Then
             ' Values are floored at FFTmax/100000 before conversion. 10*log10 of that ratio is
             ' -50, so the log plot spans -50 to 0 with FFTmax at 0.
             Dim RefernceVolt As Double = 1.0 / 100000 * FFTmax
@@ -326,7 +330,7 @@ Public Class FFTForm
                 ' FFT length stays AnzBase. Example: FmaxPerc 12.5 gives k 4; 1024 samples become
                 ' 256 repeated four times, and 48000 Hz becomes 12000 Hz, so the spectrum ends at
                 ' 6000 Hz. If k*n differs from AnzZeit, the leftover entries keep zero.
-                k = Math.Round(50 / FmaxPerc, 0) : n = CInt(AnzZeit / k)
+                k = Math.Round(50 / FmaxPerc, 0) : n = AnzZeit \ k
                 For i = 0 To k - 1
                     For j = 0 To n - 1
                         ZeitWert(i * n + j) = BaseWert(j * k)
@@ -626,10 +630,13 @@ Public Class FFTForm
     End Sub
 
     Private Sub DrawGraph()
+        If FFTAnzeige.Height <= ANZYRANDTOT Then Exit Sub
+        Dim Alt As Bitmap = FFTscreen
         FFTscreen = New Bitmap(FFTAnzeige.Width, FFTAnzeige.Height)
         MakeScale()
         DrawFFT()
         FFTAnzeige.Image = FFTscreen
+        If Alt IsNot Nothing Then Alt.Dispose()
     End Sub
 
     Private Sub B_Refresh_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles B_Refresh.Click
@@ -698,7 +705,7 @@ Public Class FFTForm
         ValX = ValuefromX(X)
         ' The cursor is drawn on a clone so that FFTscreen keeps no cursor marks for MouseLeave
         ' and the next move.
-        FFTcopy = New Bitmap(FFTAnzeige.Width, FFTAnzeige.Height) : FFTcopy = FFTscreen.Clone
+        Dim Alt As Bitmap = FFTcopy : FFTcopy = FFTscreen.Clone
         g = Graphics.FromImage(FFTcopy)
         ' With the left button held, the cross snaps to the curve value at the nearest index.
         ' Otherwise it shows the value under the pointer.
@@ -717,6 +724,8 @@ Public Class FFTForm
         L_YWert.Text = "Y=" + ScaleLabel(ValY, Math.Abs(ValY / 1000))
         g.Dispose()
         FFTAnzeige.Image = FFTcopy
+        ' The copy of the move before is released once it is no longer shown.
+        If Alt IsNot Nothing Then Alt.Dispose()
     End Sub
 
     Private Sub L_ALinLog_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles L_ALinLog.Click

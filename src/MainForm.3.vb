@@ -98,7 +98,8 @@ Partial Public Class MainForm
             MenuUpload.ToolTipText = strfile.ReadLine()
             ' The tooltip must be matched against the old Text_Start and Text_Step before they are
             ' overwritten. Matching afterwards would compare against the new language and never
-            ' find the current state.
+            ' find the current state. A tooltip that matches neither is left as it is.
+            dot = 0
             Select Case MenuRun.ToolTipText
                 Case Text_Start
                    dot = 1

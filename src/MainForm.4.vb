@@ -42,8 +42,6 @@ Partial Public Class MainForm
         Dim i, j As Byte
         Dim AnzeigeHoehe As Integer
 
-        AnzeigeHoehe = Anzeige.Height - 0 ' Padding
-
         If Me.WindowState = FormWindowState.Minimized Then
 
             ' Console darf nicht sichtbar sein, wenn das Form minimiert wird
@@ -52,8 +50,6 @@ Partial Public Class MainForm
 
         Else
 
-            CalcGraphicBasics() ' Bildkoordinaten und Skalierungskonstanten errechnen (werden bei Anzeigen und Modifizieren gebraucht)
-
             ' Haupt-Fenster (Anzeige-Fenster)
             Anzeige.Top = 44
             ' This leaves 44 pixels above for the scroll bar and 300 below for the control groups.
@@ -61,6 +57,10 @@ Partial Public Class MainForm
             Anzeige.Height = Me.Height - 44 - 300
             Anzeige.Left = 70
             Anzeige.Width = Me.Width - 70 - 80
+
+            ' Both read the display's new height.
+            AnzeigeHoehe = Anzeige.Height - 0 ' Padding
+            CalcGraphicBasics() ' Bildkoordinaten und Skalierungskonstanten errechnen (werden bei Anzeigen und Modifizieren gebraucht)
 
             ' Zeitscrollbar
             TimeScroll.Top = Anzeige.Top - 18
@@ -137,6 +137,7 @@ Partial Public Class MainForm
             L_Clk.Top = Anzeige.Bottom - 17
 
             ' Bitmap und Grafik
+            If screenshot IsNot Nothing Then screenshot.Dispose()
             screenshot = New Bitmap(Anzeige.Width, Anzeige.Height)
             FillAnzeige()
 

@@ -420,6 +420,7 @@ Partial Public Class MainForm
                 If B > AnzRange Then Call DrawDigital(1, DrawCol) Else Call DrawDigitalF(1, DrawCol)
             End If
             Bg.Dispose()
+            myBrush.Dispose()
 
             Call PointerEinzeichnen()
         End If
@@ -505,6 +506,8 @@ Partial Public Class MainForm
         Dim x2, H, B As Integer
 
         Bg = Graphics.FromImage(screenshot)
+        ' One brush marks the single pixels; it takes the colour of each bit.
+        Dim Punkt As New SolidBrush(Color.Black)
         FrameCol(0) = Pens.Black
         FrameCol(1) = Pens.Brown
         FrameCol(2) = Pens.Red
@@ -537,7 +540,7 @@ Partial Public Class MainForm
                 Y0 = Y2(i) - format * bitrepeat
                 Y = Y2(i) - formatF * bitrepeat
                 If drawpen.Color <> Color.DarkGray Then bitpen = FrameCol(i)
-                If Y0 <> Y Then Bg.DrawLine(bitpen, x1, Y, x1, Y0) Else Bg.FillRectangle(New SolidBrush(bitpen.Color), x1, Y, 1, 1)
+                If Y0 <> Y Then Bg.DrawLine(bitpen, x1, Y, x1, Y0) Else Punkt.Color = bitpen.Color : Bg.FillRectangle(Punkt, x1, Y, 1, 1)
             Next
             x2 = j
         Next
@@ -555,11 +558,12 @@ Partial Public Class MainForm
                 Next
                 Y0 = Y2(i) - format * bitrepeat
                 Y = Y2(i) - formatF * bitrepeat
-                If Y0 <> Y Then Bg.DrawLine(bitpen, x1, Y, x1, Y0) Else Bg.FillRectangle(New SolidBrush(bitpen.Color), x1, Y, 1, 1)
+                If Y0 <> Y Then Bg.DrawLine(bitpen, x1, Y, x1, Y0) Else Punkt.Color = bitpen.Color : Bg.FillRectangle(Punkt, x1, Y, 1, 1)
             Next
             x2 = j
         Next
         Bg.Dispose()
+        Punkt.Dispose()
     End Sub
 
     Private Sub DrawAnalog(ByVal drawpen As Pen)

@@ -11,6 +11,8 @@ Partial Public Class MainForm
     Private Sub DrawAnalogF(ByVal drawpen As Pen)
 
         Dim screengraph As Graphics = Graphics.FromImage(screenshot)
+        ' One brush marks the single pixels of flat stretches.
+        Dim Punkt As New SolidBrush(drawpen.Color)
         Dim untererwert As Integer
         Dim obererwert As Integer
         Dim lastint As Integer
@@ -58,7 +60,7 @@ Partial Public Class MainForm
             Else
                 ' When max and min map to the same row, a 1x1 fill marks the column so a flat
                 ' stretch still leaves a visible dot.
-                screengraph.FillRectangle(New SolidBrush(drawpen.Color), x1, ypos2, 1, 1)
+                screengraph.FillRectangle(Punkt, x1, ypos2, 1, 1)
             End If
 
             ' Carried over so the next column starts where this one ended.
@@ -68,6 +70,7 @@ Partial Public Class MainForm
 
         ' Only the local pen changes. The tail is always gray, whatever colour the caller passed.
         drawpen = Pens.DimGray
+        Punkt.Color = drawpen.Color
         ' The tail reads through NextByte, so indexes past 8191 follow the page's playback mode
         ' instead of running off the page.
         For x2 = radius To Me.Anzeige.Width - 1
@@ -90,7 +93,7 @@ Partial Public Class MainForm
             If (ypos1 <> ypos2) Then
                 screengraph.DrawLine(drawpen, x2, ypos2, x2, ypos1)
             Else
-                screengraph.FillRectangle(New SolidBrush(drawpen.Color), x2, ypos2, 1, 1)
+                screengraph.FillRectangle(Punkt, x2, ypos2, 1, 1)
             End If
 
             lastint = xs
@@ -98,6 +101,7 @@ Partial Public Class MainForm
         Next
 
         screengraph.Dispose()
+        Punkt.Dispose()
 
     End Sub
 
@@ -107,7 +111,8 @@ Partial Public Class MainForm
     ''' </summary>
     Public Sub PointerEinzeichnen()
 
-        screencopy = New Bitmap(Anzeige.Width, Anzeige.Height)
+        ' The overlay of the call before is released once the new one is shown.
+        Dim Alt As Bitmap = screencopy
 
         Dim mybyte0, myBit0 As Byte
         Dim screengraph As Graphics
@@ -319,6 +324,7 @@ Partial Public Class MainForm
         screengraph.Dispose()
 
         Anzeige.Image = screencopy
+        If Alt IsNot Nothing Then Alt.Dispose()
 
     End Sub
 

@@ -15,10 +15,11 @@ Partial Public Class MainForm
         If HWda Then
             Dim x As String = ""
             FT_Status = FT_GetDeviceString(ActiveDevice, x, &H40000001)
-            ' Any status other than 3 counts as the device being gone. All hardware state is reset
-            ' and every page is marked for upload again.
+            ' Any status other than 3 counts as the device being gone. Its handle is closed, all
+            ' hardware state is reset and every page is marked for upload again.
             If FT_Status <> 3 Then
                 HWda = False
+                FT_Status = FT_Close(FT_Handle)
                 L_HWStatus.Text = Text_HardwareOffline
                 ActiveDevice = -1
                 FT_Serial_Number = ""
@@ -65,13 +66,17 @@ Partial Public Class MainForm
                 ' DoEvents lets the status label repaint between the blocking device calls.
                 System.Windows.Forms.Application.DoEvents()
                 FT_Status = FT_OpenByDescription(FT_Description, FT_OPEN_BY_DESCRIPTION, FT_Handle)
+                ' A device that does not open stays offline; the next tick scans again.
+                If FT_Status <> FT_OK Then L_HWStatus.Text = Text_HardwareOffline : Exit Sub
                 FT_Status = FT_ResetDevice(FT_Handle)
                 FT_Status = FT_Purge(FT_Handle, FT_PURGE_RX Or FT_PURGE_TX)
                 FT_Status = FT_SetBaudRate(FT_Handle, FT_BAUD_57600)
                 FT_Status = FT_SetDataCharacteristics(FT_Handle, FT_BITS_8, FT_STOP_BITS_1, FT_PARITY_NONE)
                 ' HWda is set before the handshake. If the lock check exits below, the next tick
-                ' polls the open device instead of scanning again.
+                ' polls the open device instead of scanning again. An exchange that was cut off
+                ' when the device went away left busy set; the new connection starts idle.
                 HWda = True
+                busy = False
                 L_HWStatus.Text = "HW Check 01"
                 System.Windows.Forms.Application.DoEvents()
                 Send_Doppelbyte(&H10, 0)

@@ -152,7 +152,8 @@ Partial Public Class MainForm
         Me.ProgBar.Value = 0
         For I = 0 To 7
             ' These per-page weights only set the pace of the progress timer. For example, two
-            ' filled pages plus one cleared page give 6080, so the timer interval is 608 ms.
+            ' filled pages plus one cleared page give 6080, so the timer interval is 608 ms; with
+            ' no page to send it is 1 ms, the least a timer takes.
             If PageNeedUpdate(I) Then
                 If PageFilled(I) Then
                     SchetzwertSumme += 3000
@@ -161,7 +162,7 @@ Partial Public Class MainForm
                 End If
             End If
         Next I
-        Me.Timer_Progress.Interval = CInt(SchetzwertSumme / 10)
+        Me.Timer_Progress.Interval = Math.Max(1, CInt(SchetzwertSumme / 10))
         Me.L_Status.Text = Text_Uploading
         ' The low three bits of ParamSR are set for the duration of the upload. The command at 230
         ' sends ParamSR back as it was stored.

@@ -956,6 +956,7 @@ Public Class WaveModify
                                 ReDim Preserve AktRangeEnde(dummyi - 1)
                                 AnzErg = dummyi - 1
                                 correct = True
+                                Exit For
                             End If
                         Next
 
@@ -1151,6 +1152,7 @@ Public Class WaveModify
                 answer = MsgBox(Text_ErrorOWaveform, MsgBoxStyle.Critical + MsgBoxStyle.OkCancel, Text_Warning)
                 Exit Sub
             End Try
+            InputFile.Close()
 
             Try
                 InputFile = New System.IO.StreamReader(Myfile)

@@ -82,6 +82,37 @@ Public Class DeviceTests
         Assert.Equal(128, WaverAD_PageByte(1, 3))
         Assert.Equal(3, WaverAD_PageByte(0, 6))
         Assert.Equal(1 << 4, WaverAD_Register(6))
+        ' Implement in the open editor while the upload runs offers Upload again: with nothing
+        ' left to send, it still goes through.
+        Drive(Sub() Main.MenuClearPage.PerformClick())
+        Ui(Sub() If Not Main.MenuModWave.Checked Then Main.MenuModWave.PerformClick())
+        Drive(Sub()
+                  Main.BeginInvoke(New MethodInvoker(AddressOf Forms.WaveModify.B_Implement.PerformClick))
+                  Main.MenuUpload.PerformClick()
+              End Sub)
+        Drive(Sub() Main.MenuUpload.PerformClick())
+        Assert.True(Ui(Function() Main.MenuRun.Enabled))
+        ' Closed, not hidden: a later start of the program in this process opens it anew.
+        Ui(Sub() Forms.WaveModify.Close())
+        ' The device vanishes once the upload has begun; found again, it answers the handshake.
+        Drive(Sub() Main.MenuClearPage.PerformClick())
+        WaverAD_SetFirmwareCode(2)
+        Try
+            Drive(Sub()
+                      Main.BeginInvoke(New MethodInvoker(Sub() FT_Close(FTD2XX.FT_Handle)))
+                      Main.MenuUpload.PerformClick()
+                  End Sub)
+            Dim Bis As Date = Now.AddSeconds(15)
+            Do Until FWCode = 2 OrElse Now > Bis
+                Threading.Thread.Sleep(50)
+            Loop
+            ' A handshake that waits in vain is let go, so that the failure is reported.
+            If FWCode <> 2 Then HWda = False
+            Assert.Equal(2, CInt(FWCode))
+            WaitFor(Function() Main.L_HWStatus.Text = "Hardware ready")
+        Finally
+            WaverAD_SetFirmwareCode(1)
+        End Try
     End Sub
 
     <Fact>

@@ -99,9 +99,13 @@ Public Class UserControlTests
               End Sub,
               FileName(Function() Forms.AddControl.SaveFileDialog1, Liste),
               Sub(f) f.Close())
-        ' Opened anew, the dialog starts from its defaults; loading fills it again.
+        ' Opened anew, the dialog starts from its defaults; loading fills it again, also below a
+        ' maximum that was set under the file's minimum.
         Drive(Sub() Main.MenuAddControl.PerformClick(),
-              Sub(f) Forms.AddControl.B_Load.PerformClick(),
+              Sub(f)
+                  Forms.AddControl.T_MaxDat.Value = 3
+                  Forms.AddControl.B_Load.PerformClick()
+              End Sub,
               FileName(Function() Forms.AddControl.OpenFileDialog1, Knopf),
               Sub(f)
                   Dim A As AddControl = Forms.AddControl
@@ -113,6 +117,13 @@ Public Class UserControlTests
                   Dim A As AddControl = Forms.AddControl
                   Assert.Equal(2, A.C_ControlSelect.SelectedIndex)
                   Assert.Equal({"Low", "7", "High", "9"}, {A.DataGridView.Item(0, 0).Value, A.DataGridView.Item(1, 0).Value, A.DataGridView.Item(0, 1).Value, A.DataGridView.Item(1, 1).Value})
+                  A.B_Load.PerformClick()
+              End Sub,
+              FileName(Function() Forms.AddControl.OpenFileDialog1, Liste),
+              Sub(f)
+                  ' Loaded again, the list keeps one drop-down entry a row.
+                  Dim A As AddControl = Forms.AddControl
+                  Assert.Equal(2, A.ComboBox.Items.Count)
                   A.DataGridView.Rows.Clear()
                   A.B_Add.PerformClick()
               End Sub,

@@ -142,6 +142,12 @@ Public Class ViewTests
         ' Log axis in dB: the peak is the 0 dB reference.
         Ui(Sub() LeftClick(Forms.FFTForm.L_ALinLog))
         Assert.Equal(0.0, Ui(Function() Forms.FFTForm.FFTWert(128)), 6)
+        ' An empty page has no spectrum above DC to refer to: it stays at 0.
+        SelectPage(1)
+        Ui(Sub() Forms.FFTForm.B_Refresh.PerformClick())
+        Assert.Equal(0.0, Ui(Function() Forms.FFTForm.FFTWert(1)))
+        SelectPage(0)
+        Ui(Sub() Forms.FFTForm.B_Refresh.PerformClick())
         Ui(Sub() LeftClick(Forms.FFTForm.L_ALinLog))
         ' Twice the range holds each sample twice: twice the bins, the peak at the same frequency.
         Ui(Sub() Forms.FFTForm.B_mal2.PerformClick())
@@ -157,6 +163,10 @@ Public Class ViewTests
         ' The value under the mouse.
         Ui(Sub() Mouse(Forms.FFTForm.FFTAnzeige, "MouseMove", MouseButtons.None, 100, 40))
         Assert.StartsWith("X=", Ui(Function() Forms.FFTForm.L_XWert.Text))
+        ' Shrunk to no room for the graph, and back.
+        Dim Hoehe As Integer = Ui(Function() Forms.FFTForm.Height)
+        Ui(Sub() Forms.FFTForm.Height = 90)
+        Ui(Sub() Forms.FFTForm.Height = Hoehe)
         Ui(Sub()
                Forms.FFTForm.C_Window.SelectedIndex = 0
                Forms.FFTForm.C_Display.SelectedIndex = 3

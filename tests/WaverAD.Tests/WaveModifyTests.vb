@@ -45,6 +45,11 @@ Public Class WaveModifyTests
         Assert.Equal(128, Ui(Function() Data(0, 0, 20)))
         Assert.Equal(Color.LightGreen, Ui(Function() PageLabel(0).BackColor))
         Assert.False(Ui(Function() ModValid))
+        ' Two repeats at once, the outer one ending first: both end there.
+        OpenEditor("SM", {"16", "r"}, {"64", "@"}, {"200", "@"})
+        Ui(Sub() Forms.WaveModify.B_Try.PerformClick())
+        Assert.True(Ui(Function() ModValid))
+        Assert.Equal({CByte(7), CByte(0)}, Ui(Function() {ModWerte(279), ModWerte(280)}))
     End Sub
 
     <Fact>
