@@ -102,11 +102,12 @@ Public Class DeviceTests
                       Main.BeginInvoke(New MethodInvoker(Sub() FT_Close(FTD2XX.FT_Handle)))
                       Main.MenuUpload.PerformClick()
                   End Sub)
+            ' Read here, not through Ui: a handshake that waits in vain holds the program's
+            ' thread. It is let go, so that the failure is reported.
             Dim Bis As Date = Now.AddSeconds(15)
             Do Until FWCode = 2 OrElse Now > Bis
                 Threading.Thread.Sleep(50)
             Loop
-            ' A handshake that waits in vain is let go, so that the failure is reported.
             If FWCode <> 2 Then HWda = False
             Assert.Equal(2, CInt(FWCode))
             WaitFor(Function() Main.L_HWStatus.Text = "Hardware ready")
