@@ -301,7 +301,7 @@ Partial Public Class MainForm
     ''' again after a resize, before any Y is computed.
     ''' </summary>
     Private Sub CalcGraphicBasics()
-        Dim AnzHoehe As Integer = Anzeige.Height - 0
+        Dim AnzHoehe As Integer = Anzeige.Height
         PixPerVolt = CSng((AnzHoehe / 2 - 10) / (AMPMAXVOLT - AMPMINVOLT))
         PixPerVal = CSng((AnzHoehe / 2 - 10) / 255)
         NullVoltY = PixPerVal * 127 + 5

@@ -141,9 +141,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub DrehFreq_KnobValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DrehFreq.KnobValueChanged
-        Dim d As Double
-
-        d = (2000000 * (DrehFreq.Value + 4)) / Fdiv
         SampleFreq = CInt(Round((2000000 * (DrehFreq.Value + 4)) / Fdiv))
         T_Freq.Text = Round(SampleFreq / Adiv, 3).ToString("F3")
         If AfterInit Then Call PointerEinzeichnen()
@@ -401,7 +398,7 @@ Partial Public Class MainForm
                 End If
                 ' TimeRect.X is still B here, so this first fill clears the lower part of the
                 ' right strip.
-                TimeRect.Height = H / 2.0 + 0
+                TimeRect.Height = H / 2.0
                 TimeRect.Y = H / 2.0
                 Bg.FillRectangle(myBrush, TimeRect)
                 TimeRect.X = 0

@@ -40,7 +40,6 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
-        Dim TempInt As Integer
         Dim RegTreeBase As RegistryKey 'Basis für Zugriff auf Registryeinträge
         Dim PP As Byte
         Dim AA As Byte
@@ -48,7 +47,6 @@ Partial Public Class MainForm
         Dim IsExit As Boolean = False
         Dim ProjektPath As String
 
-        TempInt = Anzeige.Height - 0
         busy = False ' Es werden keine Daten über die Serielle (USB) Schnittstelle empfangen.
 
         RegTreeBase = Registry.CurrentUser.CreateSubKey("Software\FenriRo\WaverAD", RegistryKeyPermissionCheck.ReadWriteSubTree) 'Schlüssel auf Track 12 setzen.

@@ -440,7 +440,7 @@ Partial Public Class MainForm
                 ' rows 0-7 and interface 1 rows 8-15. With a height of 320, interface 1 bit 3 is
                 ' row 11 and lands at Anzeige.Top + 223. The division gives a Double, which is
                 ' rounded when assigned to Top.
-                IntF(i, j).Top = Anzeige.Top + ((Anzeige.Height - 0) / 16) * (i * 8 + j) + 3
+                IntF(i, j).Top = Anzeige.Top + (Anzeige.Height / 16) * (i * 8 + j) + 3
                 IntF(i, j).TextAlign = ContentAlignment.MiddleRight
                 IntF(i, j).ForeColor = Linecol(j)
                 BitVal(i, j) = New Label

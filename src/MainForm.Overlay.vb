@@ -20,7 +20,6 @@ Partial Public Class MainForm
         Dim x2 As Integer
         Dim xs As Integer
 
-        Dim halbebildhoehe As Integer = Me.Anzeige.Height - 0
         Dim max0 As Byte
         Dim min0 As Byte
         Dim ypos1 As Integer
@@ -129,8 +128,6 @@ Partial Public Class MainForm
         cursdrawpen(0) = New Pen(Color.Red)
         cursdrawpen(1) = New Pen(Color.Red)
 
-        Dim halbebildhoehe As Integer = Me.Anzeige.Height - 0
-
         ' Drawing goes onto a fresh copy, so screenshot keeps only the waveform and the overlay
         ' can be redrawn any number of times.
         screencopy = screenshot.Clone()
@@ -213,7 +210,7 @@ Partial Public Class MainForm
         End If
 
         L_TL.Left = Anzeige.Left + CursorX(b1) - L_TL.Width - 12
-        L_TL.Top = Anzeige.Bottom + 0
+        L_TL.Top = Anzeige.Bottom
 
         Sticky(b1).Left = Anzeige.Left + CursorX(b1) - 12
         Sticky(b1).Top = Anzeige.Bottom - 4
@@ -230,7 +227,7 @@ Partial Public Class MainForm
         End If
 
         L_TR.Left = Anzeige.Left + CursorX(b2) + 12
-        L_TR.Top = Anzeige.Bottom + 0
+        L_TR.Top = Anzeige.Bottom
 
         Sticky(b2).Left = Anzeige.Left + CursorX(b2)
         Sticky(b2).Top = Anzeige.Bottom - 4
@@ -380,7 +377,7 @@ Partial Public Class MainForm
 
         Dim menge0, ganzebh As Integer
 
-        ganzebh = Anzeige.Height - 0
+        ganzebh = Anzeige.Height
 
         drawpen = Pens.Coral
         'werte vom oberen und unteren modbyte index
@@ -557,9 +554,6 @@ Partial Public Class MainForm
         Dim drawpen As Pen
         Dim screengraph As Graphics = Graphics.FromImage(screencopy)
         Dim menge0, idx, aktx, akty, lasti As Integer
-
-        'bildnull kante unten
-        Dim halbebildhoehe As Integer = Anzeige.Height - 0
 
         drawpen = Pens.Coral
 

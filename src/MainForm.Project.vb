@@ -59,7 +59,7 @@ Partial Public Class MainForm
             Anzeige.Width = Me.Width - 70 - 80
 
             ' Both read the display's new height.
-            AnzeigeHoehe = Anzeige.Height - 0 ' Padding
+            AnzeigeHoehe = Anzeige.Height
             CalcGraphicBasics() ' Bildkoordinaten und Skalierungskonstanten errechnen (werden bei Anzeigen und Modifizieren gebraucht)
 
             ' Zeitscrollbar

@@ -7,8 +7,8 @@ Public Class TaskClass
     Sub BulkSendTask()
 
         Dim Sendebuffer(16383) As Byte
-        Dim BytesWritten As Integer = New Integer
-        Dim RS232Code As Integer = New Integer
+        Dim BytesWritten As Integer
+        Dim ModemStatus As Integer
         Dim Speicherzähler As Integer
         Dim Pagezähler As Byte
         For Pagezähler = 0 To 7 'je page
@@ -26,14 +26,14 @@ Public Class TaskClass
 
                     ' Two bytes per sample, channel 0 first: 8192 samples fill 16384 bytes.
                     For Speicherzähler = 0 To 8191
-                        Sendebuffer(0 + 2 * Speicherzähler) = DataSet(Pagezähler, 0, Speicherzähler)
+                        Sendebuffer(2 * Speicherzähler) = DataSet(Pagezähler, 0, Speicherzähler)
                         Sendebuffer(1 + 2 * Speicherzähler) = DataSet(Pagezähler, 1, Speicherzähler)
                     Next
 
                     busy = True
                     Do
-                        FT_Status = FT_GetModemStatus(FT_Handle, RS232Code)
-                    Loop While (RS232Code And 16) <> 0
+                        FT_Status = FT_GetModemStatus(FT_Handle, ModemStatus)
+                    Loop While (ModemStatus And 16) <> 0
 
                     FT_Status = FT_Write_Bytes(FT_Handle, Sendebuffer(0), 16384, BytesWritten)
                     busy = False
