@@ -339,7 +339,7 @@ Partial Public Class MainForm
     Private Sub CalcOffsetY()
         ' This is a linear map over 52 steps. TrackOff 57 gives OffsetMaxY and TrackOff 5 gives
         ' OffsetMinY. It matches the mirrored value sent at HW Init 12.
-        OffsetY = CSng((((OffsetMaxY - OffsetMinY) / 52) * (TrackOff.Value - 57) + OffsetMaxY))
+        OffsetY = CSng((((OffsetMaxY - OffsetMinY) / 52) * (TrackOff.Value - OFFMINVAL) + OffsetMaxY))
     End Sub
 
 #End Region

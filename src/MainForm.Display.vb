@@ -35,7 +35,7 @@ Partial Public Class MainForm
             ' again. 31 is the middle of the 5..57 span used in TrackOff_Scroll, which gives an
             ' offset byte of 31 and an OffsetVolt halfway between OFFMINVOLT and OFFMAXVOLT.
             TrackoffSave = TrackOff.Value
-            TrackOff.Value = 31
+            TrackOff.Value = OFFNULLVALSLEEP
             Call TrackOff_Scroll(sender, e)
         Else 'Analog checked
             If Not (C_Interface1.Checked) Then
@@ -94,10 +94,10 @@ Partial Public Class MainForm
         ' The device register runs opposite to the slider: value 5 sends 57 and value 57 sends 5.
         offset = 62 - TrackOff.Value
         ' Slider values 5..57 map linearly onto OFFMINVOLT..OFFMAXVOLT over 52 steps.
-        OffsetVolt = (OFFMAXVOLT - OFFMINVOLT) / 52.0F * (TrackOff.Value - 5) + OFFMINVOLT
+        OffsetVolt = (OFFMAXVOLT - OFFMINVOLT) / 52.0F * (TrackOff.Value - OFFMAXVAL) + OFFMINVOLT
         ' The offset labels follow the slider thumb: value 57 puts them at the top, and value 5
         ' puts them (Height - 26) pixels lower.
-        L_Offsetunit.Top = CInt(TrackOff.Top + 6 + (TrackOff.Height - 26) * (57 - TrackOff.Value) / 52.0)
+        L_Offsetunit.Top = CInt(TrackOff.Top + 6 + (TrackOff.Height - 26) * (OFFMINVAL - TrackOff.Value) / 52.0)
         T_Off.Top = L_Offsetunit.Top - 3
         L_Off.Top = T_Off.Top - 18
         Call FillVoltageBoxes()
@@ -150,7 +150,7 @@ Partial Public Class MainForm
     Private Sub DrehAmp_KnobValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles DrehAmp.KnobValueChanged
         ' With Minimum at 0, the factor runs linearly from 0.1 at the lowest knob position to 1.0
         ' at Maximum.
-        AmpFaktor = ((1 - 0.1F) / (DrehAmp.Maximum - DrehAmp.Minimum)) * DrehAmp.Value + 0.1F
+        AmpFaktor = ((AMPFAKTMAX - AMPFAKTMIN) / (DrehAmp.Maximum - DrehAmp.Minimum)) * DrehAmp.Value + AMPFAKTMIN
         Call FillVoltageBoxes()
         DigUpdateNeed = False
         Call FillAnzeige()

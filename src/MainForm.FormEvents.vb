@@ -185,9 +185,9 @@ Partial Public Class MainForm
         deci(0) = False
         deci(1) = False
         ' Default Met Einheit VB12
-        TrackOff.Minimum = 5
-        TrackOff.Maximum = 57
-        TrackOff.Value = 30
+        TrackOff.Minimum = OFFMAXVAL
+        TrackOff.Maximum = OFFMINVAL
+        TrackOff.Value = OFFNULLVALNOSLEEP
         ' AfterInit becomes True only after all defaults above, including the radio buttons that
         ' fire their change events, have been set.
         AfterInit = True

@@ -81,7 +81,7 @@ Partial Public Class MainForm
             ' The unit label follows the slider thumb over a value range of 5 to 57: 57 puts it at
             ' the top, 5 at the bottom. Example: value 30 places it 27/52, about half, of the way
             ' down the usable height.
-            L_Offsetunit.Top = TrackOff.Top + 6 + (TrackOff.Height - 26) * (57 - TrackOff.Value) / 52
+            L_Offsetunit.Top = TrackOff.Top + 6 + (TrackOff.Height - 26) * (OFFMINVAL - TrackOff.Value) / 52
             T_Off.Top = L_Offsetunit.Top - 3
             T_Off.Left = L_Offsetunit.Left - T_Off.Width
             L_Off.Top = T_Off.Top - 18
@@ -220,7 +220,7 @@ Partial Public Class MainForm
         R_Continuous.Checked = True
         C_Sequenced.Checked = False
         R_Manuell.Checked = True
-        TrackOff.Value = 30
+        TrackOff.Value = OFFNULLVALNOSLEEP
         TrackoffSave = OFFNULLVALNOSLEEP
         ' Setting Value in code does not raise the TrackBar's Scroll event, so the handler is
         ' called directly.

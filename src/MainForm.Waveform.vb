@@ -582,7 +582,7 @@ Partial Public Class MainForm
                 ' The current offset is saved before 31 is forced, so checking the box again can
                 ' restore it.
                 TrackoffSave = CByte(TrackOff.Value)
-                TrackOff.Value = 31
+                TrackOff.Value = OFFNULLVALSLEEP
                 TrackOff_Scroll(sender, e)
             End If
         End If
