@@ -261,18 +261,18 @@ Partial Public Class MainForm
 
     Private Sub MenuProjectLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuProjectLoad.Click
         Dim result As MsgBoxResult
-        Dim PageIdx, i, j, k, versions, startnr, subver As Integer
+        Dim dot, i, j, k, versions, startnr, subver As Integer
         Dim filename As String = "", [sbyte] As Byte
         Dim delim(1) As Char
-        Dim zeile, konf As String
+        Dim zeile, ctrlUnit As String
         Dim sr As System.IO.StreamReader
-        Dim ctrlTyp, ctrlX, ctrlCtrlBits, ctrlSSelIdx, ctrlBtnIncrTac As Byte
-        Dim ctrlMin, ctrlMax As Double
+        Dim ctrlTyp, ctrlAByte, ctrlButVal, ctrlMaxDat, ctrlMinDat As Byte
+        Dim ctrlMaxDVal, ctrlMinDVal As Double
         Dim ctrlTxt As String
-        Dim ctrlY, ctrlNum As Integer
+        Dim ctrlX, ctrlY As Integer
         Dim AnzItems As Byte
         Dim ctrlItems() As String
-        Dim ctrlStartValues() As Byte
+        Dim ctrlCodes() As Byte
 
         With OpenFileDialog1
             .Filter = Text_ProjectFiles & " (*.kwp)|*.kwp"
@@ -306,15 +306,15 @@ Partial Public Class MainForm
                 delim = " "
                 'Headerdaten lesen
                 zeile = sr.ReadLine
-                PageIdx = InStr(zeile, ".", CompareMethod.Binary)
+                dot = InStr(zeile, ".", CompareMethod.Binary)
                 startnr = InStr(zeile, ":", CompareMethod.Binary)
                 ' The first line must read "<major>.<minor>:KWP-WaverAD Project File". InStr
                 ' is 1-based and returns 0 when nothing is found, so both separators must exist
                 ' after the first character. Example: "1.3:KWP-WaverAD Project File" gives dot
                 ' position 2, colon 4, version 1 and subversion 3.
-                If PageIdx > 1 And startnr > 1 And Mid(zeile, startnr + 1) = "KWP-WaverAD Project File" Then
-                    versions = Val(Mid(zeile, 1, PageIdx - 1))
-                    subver = Val(Mid(zeile, PageIdx + 1, startnr - PageIdx - 1))
+                If dot > 1 And startnr > 1 And Mid(zeile, startnr + 1) = "KWP-WaverAD Project File" Then
+                    versions = Val(Mid(zeile, 1, dot - 1))
+                    subver = Val(Mid(zeile, dot + 1, startnr - dot - 1))
                 Else
                     result = MsgBox(Text_FileNotValid, MsgBoxStyle.Critical Or MsgBoxStyle.OkCancel, Text_Warning)
                     sr.Close()
@@ -470,14 +470,14 @@ Partial Public Class MainForm
                     ReDim Lbl(AnzCtrl - 1)
 
                     User_Console.Show() : MenuViewConsole.Checked = True
-                    ReDim ctrlItems(0), ctrlStartValues(0)  ' Arrays dürfen nachher nicht leer sein
+                    ReDim ctrlItems(0), ctrlCodes(0)  ' Arrays dürfen nachher nicht leer sein
                     For i = 0 To AnzCtrl - 1 ' Laden aller User-Widgets:
-                        ' Each widget takes a text line, a konf line and a parameter line of nine
+                        ' Each widget takes a text line, a unit line and a parameter line of nine
                         ' colon-separated fields in the order
-                        ' Typ:X:CtrlBits:Min:Max:Y:Num:SSelIdx:BtnIncrTac. A missing colon gives
+                        ' Typ:AByte:ButVal:MaxDVal:MinDVal:X:Y:MaxDat:MinDat. A missing colon gives
                         ' Mid a negative length, which throws and leads to the read-error message.
                         ctrlTxt = sr.ReadLine
-                        konf = sr.ReadLine
+                        ctrlUnit = sr.ReadLine
                         zeile = sr.ReadLine
 
                         startnr = InStr(zeile, ":", CompareMethod.Binary)
@@ -485,19 +485,23 @@ Partial Public Class MainForm
 
                         zeile = Mid(zeile, startnr + 1)
                         startnr = InStr(zeile, ":", CompareMethod.Binary)
+                        ctrlAByte = Val(Mid(zeile, 1, startnr - 1))
+
+                        zeile = Mid(zeile, startnr + 1)
+                        startnr = InStr(zeile, ":", CompareMethod.Binary)
+                        ctrlButVal = Val(Mid(zeile, 1, startnr - 1))
+
+                        zeile = Mid(zeile, startnr + 1)
+                        startnr = InStr(zeile, ":", CompareMethod.Binary)
+                        ctrlMaxDVal = Val(Mid(zeile, 1, startnr - 1))
+
+                        zeile = Mid(zeile, startnr + 1)
+                        startnr = InStr(zeile, ":", CompareMethod.Binary)
+                        ctrlMinDVal = Val(Mid(zeile, 1, startnr - 1))
+
+                        zeile = Mid(zeile, startnr + 1)
+                        startnr = InStr(zeile, ":", CompareMethod.Binary)
                         ctrlX = Val(Mid(zeile, 1, startnr - 1))
-
-                        zeile = Mid(zeile, startnr + 1)
-                        startnr = InStr(zeile, ":", CompareMethod.Binary)
-                        ctrlCtrlBits = Val(Mid(zeile, 1, startnr - 1))
-
-                        zeile = Mid(zeile, startnr + 1)
-                        startnr = InStr(zeile, ":", CompareMethod.Binary)
-                        ctrlMin = Val(Mid(zeile, 1, startnr - 1))
-
-                        zeile = Mid(zeile, startnr + 1)
-                        startnr = InStr(zeile, ":", CompareMethod.Binary)
-                        ctrlMax = Val(Mid(zeile, 1, startnr - 1))
 
                         zeile = Mid(zeile, startnr + 1)
                         startnr = InStr(zeile, ":", CompareMethod.Binary)
@@ -505,26 +509,22 @@ Partial Public Class MainForm
 
                         zeile = Mid(zeile, startnr + 1)
                         startnr = InStr(zeile, ":", CompareMethod.Binary)
-                        ctrlNum = Val(Mid(zeile, 1, startnr - 1))
+                        ctrlMaxDat = Val(Mid(zeile, 1, startnr - 1))
 
                         zeile = Mid(zeile, startnr + 1)
-                        startnr = InStr(zeile, ":", CompareMethod.Binary)
-                        ctrlSSelIdx = Val(Mid(zeile, 1, startnr - 1))
-
-                        zeile = Mid(zeile, startnr + 1)
-                        ctrlBtnIncrTac = Val(zeile)
+                        ctrlMinDat = Val(zeile)
 
                         ' The item count is followed by that many lines of the form
-                        ' "startvalue:text".
+                        ' "code:text".
                         AnzItems = Val(sr.ReadLine)
                         If AnzItems > 0 Then
 
-                            ReDim ctrlItems(AnzItems - 1), ctrlStartValues(AnzItems - 1)
+                            ReDim ctrlItems(AnzItems - 1), ctrlCodes(AnzItems - 1)
 
                             For j = 0 To AnzItems - 1
                                 zeile = sr.ReadLine
                                 startnr = InStr(zeile, ":", CompareMethod.Binary)
-                                ctrlStartValues(j) = CByte(Val(Mid(zeile, 1, startnr - 1)))
+                                ctrlCodes(j) = CByte(Val(Mid(zeile, 1, startnr - 1)))
                                 ctrlItems(j) = Mid(zeile, startnr + 1)
                             Next j
 
@@ -534,15 +534,15 @@ Partial Public Class MainForm
                         ' other type creates no widget for that index.
                         Select Case ctrlTyp
                             Case 0
-                                MakeTurnKnob(i, ctrlX, ctrlY, ctrlNum, ctrlTxt, _
-                                ctrlMin, ctrlMax, ctrlSSelIdx, ctrlBtnIncrTac, ctrlCtrlBits, konf)
+                                MakeTurnKnob(i, ctrlAByte, ctrlX, ctrlY, ctrlTxt, _
+                                ctrlMaxDVal, ctrlMinDVal, ctrlMaxDat, ctrlMinDat, ctrlButVal, ctrlUnit)
                             Case 1
-                                MakeTrackBar(i, ctrlX, ctrlY, ctrlNum, ctrlTxt, _
-                                ctrlMin, ctrlMax, ctrlSSelIdx, ctrlBtnIncrTac, ctrlCtrlBits, konf)
+                                MakeTrackBar(i, ctrlAByte, ctrlX, ctrlY, ctrlTxt, _
+                                ctrlMaxDVal, ctrlMinDVal, ctrlMaxDat, ctrlMinDat, ctrlButVal, ctrlUnit)
                             Case 2
-                                MakeComboBox(i, ctrlX, ctrlY, ctrlNum, ctrlTxt, ctrlItems, ctrlStartValues)
+                                MakeComboBox(i, ctrlAByte, ctrlX, ctrlY, ctrlTxt, ctrlItems, ctrlCodes)
                             Case 3
-                                MakePushButton(i, ctrlX, ctrlY, ctrlNum, ctrlTxt, ctrlCtrlBits)
+                                MakePushButton(i, ctrlAByte, ctrlX, ctrlY, ctrlTxt, ctrlButVal)
                         End Select
                     Next i
                     ' Runs once, after all widgets exist.
