@@ -248,17 +248,17 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub PageClick(ByVal sender As Object, ByVal e As MouseEventArgs)
-        Dim PageLabel As LabelRename
+        Dim oDlg As LabelRename
 
         If e.Button = Windows.Forms.MouseButtons.Right Then
-            PageLabel = LabelRename
-            PageLabel.Text = Text_RenamePageLabel
-            PageLabel.LabelName.Text = sender.text
-            PageLabel.LabelName.Select()
-            If PageLabel.ShowDialog() = Windows.Forms.DialogResult.OK Then
-                sender.text = PageLabel.LabelName.Text
+            oDlg = LabelRename
+            oDlg.Text = Text_RenamePageLabel
+            oDlg.LabelName.Text = sender.text
+            oDlg.LabelName.Select()
+            If oDlg.ShowDialog() = Windows.Forms.DialogResult.OK Then
+                sender.text = oDlg.LabelName.Text
             End If
-            PageLabel = Nothing
+            oDlg = Nothing
         Else
             If e.Button = Windows.Forms.MouseButtons.Left Then
                 ' The page number comes from the first character of the control's name, so page
@@ -274,12 +274,12 @@ Partial Public Class MainForm
     End Sub
 
 
-    Private Sub L_T1_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles L_TL.Click
+    Private Sub L_TL_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles L_TL.Click
         TimeModeL = Not TimeModeL
         Call PointerEinzeichnen()
     End Sub
 
-    Private Sub L_T2_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles L_TR.Click
+    Private Sub L_TR_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles L_TR.Click
         TimeModeR = Not TimeModeR
         Call PointerEinzeichnen()
     End Sub
@@ -424,8 +424,8 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub DrawDigital(ByVal datanr As Byte, ByVal drawpen As Pen)
-        Dim i As Byte, X0, Y0 As Integer, Y1(7), Y(7) As Integer
-        Dim format As Byte
+        Dim i As Byte, X0, Xnext As Integer, Y1(7), Y(7) As Integer
+        Dim nV As Byte
         Dim FrameCol(7) As Pen, bitpen As Pen
         Dim bitrepeat As Integer
         Dim Bg As System.Drawing.Graphics
@@ -461,30 +461,29 @@ Partial Public Class MainForm
                 If drawpen.Color <> Color.DarkGray Then bitpen = FrameCol(i)
                 StepY = Y1(i) - ((DataSet(ActivePage, datanr, x1) And 2 ^ i) >> i) * bitrepeat
                 If StepY <> Y(i) Then Bg.DrawLine(bitpen, X0, Y(i), X0, StepY)
-                ' Y0 holds the X position of the next sample here, not a Y value.
-                Y0 = XFromIndex(x1 + 1, False)
-                Bg.DrawLine(bitpen, X0, StepY, Y0, StepY)
+                Xnext = XFromIndex(x1 + 1, False)
+                Bg.DrawLine(bitpen, X0, StepY, Xnext, StepY)
                 Y(i) = StepY
             Next
-            X0 = Y0
+            X0 = Xnext
         Next
 
         ' Samples past AnzBis come from NextByte and are drawn dim until the trace passes the
         ' right edge.
         bitpen = Pens.DimGray
         x1 = AnzBis + 1
-        Y0 = XFromIndex(x1 + 1, False)
-        While Y0 < Anzeige.Width + 10
-            format = NextByte(datanr, x1)
+        Xnext = XFromIndex(x1 + 1, False)
+        While Xnext < Anzeige.Width + 10
+            nV = NextByte(datanr, x1)
             For i = 0 To 7
-                StepY = Y1(i) - ((format And 2 ^ i) >> i) * bitrepeat
+                StepY = Y1(i) - ((nV And 2 ^ i) >> i) * bitrepeat
                 If StepY <> Y(i) Then Bg.DrawLine(bitpen, X0, Y(i), X0, StepY)
-                Bg.DrawLine(bitpen, X0, StepY, Y0, StepY)
+                Bg.DrawLine(bitpen, X0, StepY, Xnext, StepY)
                 Y(i) = StepY
             Next
-            X0 = Y0
+            X0 = Xnext
             x1 = x1 + 1
-            Y0 = XFromIndex(x1 + 1, False)
+            Xnext = XFromIndex(x1 + 1, False)
         End While
         ' The last level is extended to the right edge.
         For i = 0 To 7
@@ -495,7 +494,7 @@ Partial Public Class MainForm
 
     Private Sub DrawDigitalF(ByVal datanr As Byte, ByVal drawpen As Pen)
         Dim i As Byte, Y0, Y, Y2(7) As Integer
-        Dim format, formatF As Byte
+        Dim bitmax, bitmin As Byte
         Dim FrameCol(7) As Pen, bitpen As Pen
         Dim bitrepeat As Integer, j As Integer, k As Integer
         Dim Bg As System.Drawing.Graphics
@@ -525,17 +524,17 @@ Partial Public Class MainForm
         For x1 = 0 To B - 1
             j = Floor(IndexFromX(x1, False, True))
             For i = 0 To 7
-                format = (DataSet(ActivePage, datanr, x2) And 2 ^ i) >> i
-                formatF = format
+                bitmax = (DataSet(ActivePage, datanr, x2) And 2 ^ i) >> i
+                bitmin = bitmax
                 ' This scans the range from the previous column's last sample to this column's. If
                 ' the bit both rose and fell inside it, a vertical bar spans both levels;
                 ' otherwise a single pixel marks the level.
                 For k = x2 + 1 To j
-                    format = Max(format, (DataSet(ActivePage, datanr, k) And 2 ^ i) >> i)
-                    formatF = Min(formatF, (DataSet(ActivePage, datanr, k) And 2 ^ i) >> i)
+                    bitmax = Max(bitmax, (DataSet(ActivePage, datanr, k) And 2 ^ i) >> i)
+                    bitmin = Min(bitmin, (DataSet(ActivePage, datanr, k) And 2 ^ i) >> i)
                 Next
-                Y0 = Y2(i) - format * bitrepeat
-                Y = Y2(i) - formatF * bitrepeat
+                Y0 = Y2(i) - bitmax * bitrepeat
+                Y = Y2(i) - bitmin * bitrepeat
                 If drawpen.Color <> Color.DarkGray Then bitpen = FrameCol(i)
                 If Y0 <> Y Then Bg.DrawLine(bitpen, x1, Y, x1, Y0) Else Punkt.Color = bitpen.Color : Bg.FillRectangle(Punkt, x1, Y, 1, 1)
             Next
@@ -547,14 +546,14 @@ Partial Public Class MainForm
         For x1 = B To Anzeige.Width - 1
             j = Floor(IndexFromX(x1, False, False))
             For i = 0 To 7
-                format = (NextByte(datanr, x2) And 2 ^ i) >> i
-                formatF = format
+                bitmax = (NextByte(datanr, x2) And 2 ^ i) >> i
+                bitmin = bitmax
                 For k = x2 + 1 To j
-                    format = Max(format, (NextByte(datanr, k) And 2 ^ i) >> i)
-                    formatF = Min(formatF, (NextByte(datanr, k) And 2 ^ i) >> i)
+                    bitmax = Max(bitmax, (NextByte(datanr, k) And 2 ^ i) >> i)
+                    bitmin = Min(bitmin, (NextByte(datanr, k) And 2 ^ i) >> i)
                 Next
-                Y0 = Y2(i) - format * bitrepeat
-                Y = Y2(i) - formatF * bitrepeat
+                Y0 = Y2(i) - bitmax * bitrepeat
+                Y = Y2(i) - bitmin * bitrepeat
                 If Y0 <> Y Then Bg.DrawLine(bitpen, x1, Y, x1, Y0) Else Punkt.Color = bitpen.Color : Bg.FillRectangle(Punkt, x1, Y, 1, 1)
             Next
             x2 = j

@@ -123,7 +123,7 @@ Partial Public Class MainForm
         End If
     End Sub
 
-    Private Sub MenuOpenConsole_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuViewConsole.Click
+    Private Sub MenuViewConsole_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuViewConsole.Click
         ' The menu's Checked state mirrors whether the console is shown.
         If Not MenuViewConsole.Checked Then
             User_Console.Show()
