@@ -13,8 +13,7 @@ Partial Public Class MainForm
         Dim screengraph As Graphics = Graphics.FromImage(screenshot)
         ' One brush marks the single pixels of flat stretches.
         Dim Punkt As New SolidBrush(drawpen.Color)
-        Dim untererwert As Integer
-        Dim obererwert As Integer
+        Dim k As Integer
         Dim lastint As Integer
         Dim x1 As Integer
         Dim x2 As Integer
@@ -25,13 +24,13 @@ Partial Public Class MainForm
         Dim ypos1 As Integer
         Dim ypos2 As Integer
 
-        Dim radius As Integer = Me.Anzeige.Width - 16
+        Dim Breite As Integer = Me.Anzeige.Width - 16
 
         CalcOffsetY()
         lastint = AnzVon
 
         'Bild zeichnen bis zum rechten rand (also eine pixelreihe zu wenig)
-        For x1 = 0 To radius - 1
+        For x1 = 0 To Breite - 1
 
             ' Each column covers the samples from the previous column's last index through xs.
             ' Adjacent columns share one sample, so a step between them is still drawn as a joined
@@ -45,9 +44,9 @@ Partial Public Class MainForm
             ' Seeded with the shared sample. If xs does not advance past lastint, the inner loop
             ' is skipped and the column shows that one sample.
             min0 = max0
-            For obererwert = lastint + 1 To xs
-                max0 = Math.Max(max0, DataSet(ActivePage, 0, obererwert))
-                min0 = Math.Min(min0, DataSet(ActivePage, 0, obererwert))
+            For k = lastint + 1 To xs
+                max0 = Math.Max(max0, DataSet(ActivePage, 0, k))
+                min0 = Math.Min(min0, DataSet(ActivePage, 0, k))
             Next
 
             ypos1 = YFromValue(max0)
@@ -72,16 +71,16 @@ Partial Public Class MainForm
         Punkt.Color = drawpen.Color
         ' The tail reads through NextByte, so indexes past 8191 follow the page's playback mode
         ' instead of running off the page.
-        For x2 = radius To Me.Anzeige.Width - 1
+        For x2 = Breite To Me.Anzeige.Width - 1
 
             xs = Math.Floor(IndexFromX(x2, False, False))
 
 
             max0 = NextByte(0, lastint)
             min0 = max0
-            For untererwert = lastint + 1 To xs
-                max0 = Math.Max(max0, NextByte(0, untererwert))
-                min0 = Math.Min(min0, NextByte(0, untererwert))
+            For k = lastint + 1 To xs
+                max0 = Math.Max(max0, NextByte(0, k))
+                min0 = Math.Min(min0, NextByte(0, k))
             Next
 
 
@@ -113,18 +112,18 @@ Partial Public Class MainForm
         ' The overlay of the call before is released once the new one is shown.
         Dim Alt As Bitmap = screencopy
 
-        Dim mybyte0, myBit0 As Byte
+        Dim BitL, BitR As Byte
         Dim screengraph As Graphics
         Dim pointX As Integer
 
         Dim b1, b2, chipnr, bitnr As Byte
         Dim ypos() As Integer = New Integer() {0, 0}
-        Dim radius As Integer
+        Dim Breite As Integer
         Dim volt() As Single = New Single() {0, 0}
         Dim cursdrawpen(), cursframpen As Pen '1=pen für cursor 2=pen für modifywave-rahmen 
 
         cursdrawpen = New Pen(1) {}
-        radius = Me.Anzeige.Width - 16
+        Breite = Me.Anzeige.Width - 16
         cursdrawpen(0) = New Pen(Color.Red)
         cursdrawpen(1) = New Pen(Color.Red)
 
@@ -148,7 +147,7 @@ Partial Public Class MainForm
         CursorX(0) = XFromIndex(CursorIdx(0), IsLinksC(0))
         If CursorX(0) < 0 Then CursorX(0) = 0
         ' The line is clamped so it stays on screen and never enters the 16-pixel tail.
-        If CursorX(0) > radius - 1 Then CursorX(0) = radius - 1
+        If CursorX(0) > Breite - 1 Then CursorX(0) = Breite - 1
         screengraph.DrawLine(cursdrawpen(0), CursorX(0), 0, CursorX(0), Me.Anzeige.Height)
 
         'rechte kante: cursoridx > anzvon & < anzbis oder =
@@ -161,7 +160,7 @@ Partial Public Class MainForm
         End If
         CursorX(1) = XFromIndex(CursorIdx(1), IsLinksC(1))
         If CursorX(1) < 0 Then CursorX(1) = 0
-        If CursorX(1) > (radius - 1) Then CursorX(1) = radius - 1
+        If CursorX(1) > (Breite - 1) Then CursorX(1) = Breite - 1
         screengraph.DrawLine(cursdrawpen(1), CursorX(1), 0, CursorX(1), Me.Anzeige.Height)
 
         'rahmenlinie der modify wave einzeichnen
@@ -189,11 +188,11 @@ Partial Public Class MainForm
         'runstate einzeichnen
         If Not MenuModWave.Checked Then
 
-            Dim backgnd22 As Pen = New Pen(Color.LightBlue)
+            Dim runpen As Pen = New Pen(Color.LightBlue)
             ' The +0.5 places the line half a sample past ActAddress. This marker is drawn only
             ' while no edit frame is shown.
             pointX = XFromIndex(ActAddress + 0.5, False)
-            screengraph.DrawLine(backgnd22, pointX, 0, pointX, Me.Anzeige.Height)
+            screengraph.DrawLine(runpen, pointX, 0, pointX, Me.Anzeige.Height)
 
         End If
 
@@ -243,17 +242,17 @@ Partial Public Class MainForm
         L_F.Top = Anzeige.Bottom + 30
 
 
-        Dim iobuf(1) As Integer
-        iobuf(0) = Math.Floor(CursorIdx(b1))
-        iobuf(1) = Math.Floor(CursorIdx(b2))
+        Dim sampleidx(1) As Integer
+        sampleidx(0) = Math.Floor(CursorIdx(b1))
+        sampleidx(1) = Math.Floor(CursorIdx(b2))
 
         ' A cursor may sit one past the last sample. Clamping to 8191 keeps both reads inside the
         ' 8192-sample page.
-        If iobuf(1) > &H1FFF Then iobuf(1) = &H1FFF
-        If iobuf(0) > &H1FFF Then iobuf(0) = &H1FFF
+        If sampleidx(1) > &H1FFF Then sampleidx(1) = &H1FFF
+        If sampleidx(0) > &H1FFF Then sampleidx(0) = &H1FFF
 
-        volt(0) = VoltFromValue(DataSet(ActivePage, 0, iobuf(0)))
-        volt(1) = VoltFromValue(DataSet(ActivePage, 0, iobuf(1)))
+        volt(0) = VoltFromValue(DataSet(ActivePage, 0, sampleidx(0)))
+        volt(1) = VoltFromValue(DataSet(ActivePage, 0, sampleidx(1)))
 
         Dim hoeher As Byte
         Dim niedriger As Byte
@@ -269,8 +268,8 @@ Partial Public Class MainForm
         End If
 
         CalcOffsetY()
-        ypos(hoeher) = YFromValue(DataSet(ActivePage, 0, iobuf(hoeher)))
-        ypos(niedriger) = YFromValue(DataSet(ActivePage, 0, iobuf(niedriger)))
+        ypos(hoeher) = YFromValue(DataSet(ActivePage, 0, sampleidx(hoeher)))
+        ypos(niedriger) = YFromValue(DataSet(ActivePage, 0, sampleidx(niedriger)))
 
         L_V2.Text = volt(hoeher).ToString("F2") & "V"
         L_V2.Top = Anzeige.Top + ypos(hoeher) - L_V2.Height
@@ -288,24 +287,24 @@ Partial Public Class MainForm
             For bitnr = 0 To 7
                 ' This isolates one bit. For example, for value 5 and bit 2, (5 And 4) >> 2 = 1.
                 ' Each label reads as left-cursor bit / right-cursor bit.
-                mybyte0 = (DataSet(ActivePage, chipnr, iobuf(0)) And (2 ^ bitnr)) >> bitnr
-                myBit0 = (DataSet(ActivePage, chipnr, iobuf(1)) And (2 ^ bitnr)) >> bitnr
-                BitVal(chipnr, bitnr).Text = mybyte0.ToString + "/" + myBit0.ToString
+                BitL = (DataSet(ActivePage, chipnr, sampleidx(0)) And (2 ^ bitnr)) >> bitnr
+                BitR = (DataSet(ActivePage, chipnr, sampleidx(1)) And (2 ^ bitnr)) >> bitnr
+                BitVal(chipnr, bitnr).Text = BitL.ToString + "/" + BitR.ToString
             Next
         Next
 
         ' The letter between the two values marks the base: "d" for decimal with three digits, "h"
         ' for two hex digits.
         If deci(0) Then
-            ByteVal0.Text = (DataSet(ActivePage, 0, iobuf(0))).ToString("D3") & "d" + DataSet(ActivePage, 0, iobuf(1)).ToString("D3")
+            ByteVal0.Text = (DataSet(ActivePage, 0, sampleidx(0))).ToString("D3") & "d" + DataSet(ActivePage, 0, sampleidx(1)).ToString("D3")
         Else
-            ByteVal0.Text = (DataSet(ActivePage, 0, iobuf(0))).ToString("X2") & "h" + DataSet(ActivePage, 0, iobuf(1)).ToString("X2")
+            ByteVal0.Text = (DataSet(ActivePage, 0, sampleidx(0))).ToString("X2") & "h" + DataSet(ActivePage, 0, sampleidx(1)).ToString("X2")
         End If
 
         If deci(1) Then
-            ByteVal1.Text = (DataSet(ActivePage, 1, iobuf(0))).ToString("D3") & "d" + DataSet(ActivePage, 1, iobuf(1)).ToString("D3")
+            ByteVal1.Text = (DataSet(ActivePage, 1, sampleidx(0))).ToString("D3") & "d" + DataSet(ActivePage, 1, sampleidx(1)).ToString("D3")
         Else
-            ByteVal1.Text = (DataSet(ActivePage, 1, iobuf(0))).ToString("X2") & "h" + DataSet(ActivePage, 1, iobuf(1)).ToString("X2")
+            ByteVal1.Text = (DataSet(ActivePage, 1, sampleidx(0))).ToString("X2") & "h" + DataSet(ActivePage, 1, sampleidx(1)).ToString("X2")
         End If
 
 
@@ -313,7 +312,7 @@ Partial Public Class MainForm
         If R_Analog.Checked Then
             'cursorstrich1
             screengraph.DrawLine(cursdrawpen(b1), CursorX(b1), ypos(0), Anzeige.Width, ypos(0))
-            ' ypos keeps the cursor slot order of iobuf, so ypos(0) is the level of b1's sample.
+            ' ypos keeps the cursor slot order of sampleidx, so ypos(0) is the level of b1's sample.
             ' Each line runs from its cursor to the right edge.
             screengraph.DrawLine(cursdrawpen(b2), CursorX(b2), ypos(1), Anzeige.Width, ypos(1))
         End If
@@ -375,21 +374,21 @@ Partial Public Class MainForm
         Dim bity(7) As Integer
         Dim hoch(7) As Integer
 
-        Dim menge0, ganzebh As Integer
+        Dim firsti, ganzebh As Integer
 
         ganzebh = Anzeige.Height
 
         drawpen = Pens.Coral
         'werte vom oberen und unteren modbyte index
-        menge0 = ModIdx(LinksM)
+        firsti = ModIdx(LinksM)
         lasti = ModIdx(RechtsM)
 
         ' Equal edges mean there is no edit span, so nothing is drawn.
-        If menge0 <> lasti Then 'true=ohne mod wave
+        If firsti <> lasti Then 'true=ohne mod wave
 
             ' The first vertical at the left edge joins the page sample before the span to the
             ' first edited value. It exists only if such a sample exists.
-            aktx = XFromIndex(menge0, True)
+            aktx = XFromIndex(firsti, True)
             yoffsett = ganzebh / 16 - 6
 
             Dim b1 As Byte
@@ -401,19 +400,19 @@ Partial Public Class MainForm
                 ' row bottom and rises by the row height minus 6. For example, a height of 320
                 ' puts chip 0 bit 0 at y 17 low and y 3 high.
                 hoch(b1) = (b1 + 1 + datanr * 8) * ganzebh / 16 - 3
-                akty(b1) = hoch(b1) - ((ModWerte(menge0) And (2 ^ b1)) >> b1) * yoffsett
+                akty(b1) = hoch(b1) - ((ModWerte(firsti) And (2 ^ b1)) >> b1) * yoffsett
 
             Next
 
             'erstes strichbyte
-            If menge0 > 0 Then
+            If firsti > 0 Then
 
                 'strich an der aktuellen position zwischen spalten zeichnen
                 'werte vom vorherigen byte
 
                 For b1 = 0 To 7
 
-                    bity(b1) = hoch(b1) - ((DataSet(ActivePage, datanr, menge0 - 1) And (2 ^ b1)) >> b1) * yoffsett
+                    bity(b1) = hoch(b1) - ((DataSet(ActivePage, datanr, firsti - 1) And (2 ^ b1)) >> b1) * yoffsett
                     screengraph.DrawLine(drawpen, aktx, bity(b1), aktx, akty(b1))
 
                 Next
@@ -426,7 +425,7 @@ Partial Public Class MainForm
             ' ModWerte(lasti) was just overwritten with the page's own sample at lasti, on every
             ' redraw. The last step therefore returns to the unedited data. Mod 8192 covers lasti
             ' = 8192.
-            For idx = menge0 + 1 To lasti
+            For idx = firsti + 1 To lasti
 
                 nextx = XFromIndex(idx, False)
 
@@ -471,7 +470,7 @@ Partial Public Class MainForm
         Dim drawpen As Pen
         Dim screengraph As Graphics = Graphics.FromImage(screencopy)
         Dim yoffsett As Integer
-        Dim menge0 As Integer
+        Dim firsti As Integer
         Dim idx As Integer
         Dim aktx As Integer
         Dim hochl As Integer
@@ -484,27 +483,27 @@ Partial Public Class MainForm
         drawpen = Pens.Coral
 
         'werte vom oberen und unteren modbyte index
-        menge0 = ModIdx(LinksM)
+        firsti = ModIdx(LinksM)
         lasti = ModIdx(RechtsM)
 
-        If menge0 <> lasti Then 'true= ohne mod wave
+        If firsti <> lasti Then 'true= ohne mod wave
 
-            aktx = XFromIndex(menge0, True)
+            aktx = XFromIndex(firsti, True)
             yoffsett = ganzebh / 16 - 6
 
             'werte für den oberen wert oberkante=datanr=0
             hoch = (bitnr + 1 + datanr * 8) * ganzebh / 16 - 3
 
             'modwerte shift operator
-            hochl = hoch - ((ModWerte(menge0) And (2 ^ bitnr)) >> bitnr) * yoffsett
+            hochl = hoch - ((ModWerte(firsti) And (2 ^ bitnr)) >> bitnr) * yoffsett
 
             Dim nextx, bity As Integer
 
             'erstes strichbyte
-            If menge0 > 0 Then
+            If firsti > 0 Then
                 'strich an der aktuellen position zwischen spalten zeichnen
                 'werte vom vorherigen byte
-                bity = hoch - ((DataSet(ActivePage, datanr, menge0 - 1) And (2 ^ bitnr)) >> bitnr) * yoffsett
+                bity = hoch - ((DataSet(ActivePage, datanr, firsti - 1) And (2 ^ bitnr)) >> bitnr) * yoffsett
                 screengraph.DrawLine(drawpen, aktx, bity, aktx, hochl)
             End If
 
@@ -514,7 +513,7 @@ Partial Public Class MainForm
 
 
             ' The same closing rule applies: the step into lasti uses the page's own sample.
-            For idx = menge0 + 1 To lasti
+            For idx = firsti + 1 To lasti
 
                 nextx = XFromIndex(idx, False)
 
@@ -553,32 +552,32 @@ Partial Public Class MainForm
 
         Dim drawpen As Pen
         Dim screengraph As Graphics = Graphics.FromImage(screencopy)
-        Dim menge0, idx, aktx, akty, lasti As Integer
+        Dim firsti, idx, aktx, akty, lasti As Integer
 
         drawpen = Pens.Coral
 
         'werte vom oberen und unteren modbyte index
-        menge0 = ModIdx(LinksM)
+        firsti = ModIdx(LinksM)
         lasti = ModIdx(RechtsM)
 
 
-        If menge0 <> lasti Then 'true= ohne mod wave
+        If firsti <> lasti Then 'true= ohne mod wave
 
-            aktx = XFromIndex(menge0, True)
+            aktx = XFromIndex(firsti, True)
 
             CalcOffsetY()
 
-            akty = YFromValue(ModWerte(menge0))
+            akty = YFromValue(ModWerte(firsti))
 
             Dim nextx, nexty As Integer
 
             'erstes strichbyte
 
-            If menge0 > 0 Then
+            If firsti > 0 Then
 
                 'strich an der aktuellen position zwischen spalten zeichnen
                 'werte vom vorherigen byte
-                nexty = YFromValue(DataSet(ActivePage, 0, menge0 - 1))
+                nexty = YFromValue(DataSet(ActivePage, 0, firsti - 1))
                 screengraph.DrawLine(drawpen, aktx, nexty, aktx, akty)
 
             End If
@@ -588,7 +587,7 @@ Partial Public Class MainForm
 
 
             ' The same closing rule applies: the step into lasti uses the page's own sample.
-            For idx = menge0 + 1 To lasti
+            For idx = firsti + 1 To lasti
 
                 nextx = XFromIndex(idx, False)
 
