@@ -29,19 +29,19 @@ Partial Public Class MainForm
             End Try
             Try
                 WaveStream.BaseStream.Seek(0, SeekOrigin.Begin)
-                Dim Wavedaten As Integer
-                Dim Wavefreq As Integer
-                Dim htlpstr1 As String
+                Dim VersMajor As Integer
+                Dim Index As Integer
+                Dim zeile As String
                 Dim hlpcsv1, hlpcsv2 As String
-                Dim kommapos, dppos, Wavevers As Integer
-                Dim wertint As Double
+                Dim kommapos, dppos, VersMinor As Integer
+                Dim wert As Double
                 Dim Wertchar(1) As Char
                 Dim [IF] As Byte
                 If Mid(WaveformPfad, Len(WaveformPfad) - 3).ToLower = ".csv" Then
-                    htlpstr1 = WaveStream.ReadLine
+                    zeile = WaveStream.ReadLine
                     ' A first line without a comma puts the whole file in single-column mode. Any
                     ' comma selects two columns.
-                    kommapos = InStr(htlpstr1, ",")
+                    kommapos = InStr(zeile, ",")
                     Dim DatCSVmode As Boolean
                     If kommapos = 0 Then
                         DatCSVmode = True
@@ -72,74 +72,74 @@ Partial Public Class MainForm
                     WaveStream.Close()
                     WaveStream = New StreamReader(WaveformPfad)
                     WaveStream.BaseStream.Seek(0, SeekOrigin.Begin)
-                    Wavefreq = 0
+                    Index = 0
                     ' At most 8192 samples are read, and lines past that are ignored.
-                    While Wavefreq < 8192 And WaveStream.EndOfStream = False
-                        htlpstr1 = WaveStream.ReadLine
+                    While Index < 8192 And WaveStream.EndOfStream = False
+                        zeile = WaveStream.ReadLine
                         If DatCSVmode = True Then
                             ' Val reads the leading number and gives 0 for text it cannot parse.
                             ' Clamping keeps CByte from overflowing, so "300" becomes 255 and "-5"
                             ' becomes 0.
-                            wertint = (Val(htlpstr1))
-                            If wertint < 0 Then : wertint = 0 : End If
-                            If wertint >= 255 Then : wertint = 255 : End If
-                            DataSet(ActivePage, [IF], Wavefreq) = CByte(wertint)
-                            DataMin(ActivePage, [IF]) = Math.Min(DataMin(ActivePage, [IF]), DataSet(ActivePage, [IF], Wavefreq))
-                            DataMax(ActivePage, [IF]) = Math.Max(DataMax(ActivePage, [IF]), DataSet(ActivePage, [IF], Wavefreq))
+                            wert = Val(zeile)
+                            If wert < 0 Then : wert = 0 : End If
+                            If wert >= 255 Then : wert = 255 : End If
+                            DataSet(ActivePage, [IF], Index) = CByte(wert)
+                            DataMin(ActivePage, [IF]) = Math.Min(DataMin(ActivePage, [IF]), DataSet(ActivePage, [IF], Index))
+                            DataMax(ActivePage, [IF]) = Math.Max(DataMax(ActivePage, [IF]), DataSet(ActivePage, [IF], Index))
                         Else
                             ' The line is split at the first comma, and an empty field on either
                             ' side counts as 0. For example, ",40" gives 0 and 40, and "12," gives
                             ' 12 and 0.
-                            kommapos = InStr(htlpstr1, ",")
+                            kommapos = InStr(zeile, ",")
                             If kommapos > 1 Then
-                                hlpcsv1 = Mid(htlpstr1, 1, kommapos - 1)
+                                hlpcsv1 = Mid(zeile, 1, kommapos - 1)
                             ElseIf kommapos = 1 Then
                                 hlpcsv1 = "0"
                             Else
-                                hlpcsv1 = htlpstr1
+                                hlpcsv1 = zeile
                             End If
-                            If kommapos < Len(htlpstr1) Then
-                                hlpcsv2 = Mid(htlpstr1, kommapos + 1)
+                            If kommapos < Len(zeile) Then
+                                hlpcsv2 = Mid(zeile, kommapos + 1)
                             Else
                                 hlpcsv2 = "0"
                             End If
-                            wertint = (Val(hlpcsv1))
-                            If wertint < 0 Then : wertint = 0 : End If
-                            If wertint >= 255 Then : wertint = 255 : End If
-                            DataSet(ActivePage, 0, Wavefreq) = CByte(wertint)
-                            DataMin(ActivePage, 0) = Math.Min(DataMin(ActivePage, 0), DataSet(ActivePage, 0, Wavefreq))
-                            DataMax(ActivePage, 0) = Math.Max(DataMax(ActivePage, 0), DataSet(ActivePage, 0, Wavefreq))
-                            wertint = (Val(hlpcsv2))
-                            If wertint < 0 Then : wertint = 0 : End If
-                            If wertint >= 255 Then : wertint = 255 : End If
-                            DataSet(ActivePage, 1, Wavefreq) = CByte(wertint)
-                            DataMin(ActivePage, 1) = Math.Min(DataMin(ActivePage, 1), DataSet(ActivePage, 1, Wavefreq))
-                            DataMax(ActivePage, 1) = Math.Max(DataMax(ActivePage, 1), DataSet(ActivePage, 1, Wavefreq))
+                            wert = Val(hlpcsv1)
+                            If wert < 0 Then : wert = 0 : End If
+                            If wert >= 255 Then : wert = 255 : End If
+                            DataSet(ActivePage, 0, Index) = CByte(wert)
+                            DataMin(ActivePage, 0) = Math.Min(DataMin(ActivePage, 0), DataSet(ActivePage, 0, Index))
+                            DataMax(ActivePage, 0) = Math.Max(DataMax(ActivePage, 0), DataSet(ActivePage, 0, Index))
+                            wert = Val(hlpcsv2)
+                            If wert < 0 Then : wert = 0 : End If
+                            If wert >= 255 Then : wert = 255 : End If
+                            DataSet(ActivePage, 1, Index) = CByte(wert)
+                            DataMin(ActivePage, 1) = Math.Min(DataMin(ActivePage, 1), DataSet(ActivePage, 1, Index))
+                            DataMax(ActivePage, 1) = Math.Max(DataMax(ActivePage, 1), DataSet(ActivePage, 1, Index))
                         End If
-                        Wavefreq += 1
+                        Index += 1
                     End While
                     ' Rest des Feldes bitte leer machen
-                    If Wavefreq < 8192 Then
-                        While Wavefreq < 8192
+                    If Index < 8192 Then
+                        While Index < 8192
                             If DatCSVmode = True Then
-                                DataSet(ActivePage, [IF], Wavefreq) = 128
+                                DataSet(ActivePage, [IF], Index) = 128
                             Else
-                                DataSet(ActivePage, 0, Wavefreq) = 128
-                                DataSet(ActivePage, 1, Wavefreq) = 128
+                                DataSet(ActivePage, 0, Index) = 128
+                                DataSet(ActivePage, 1, Index) = 128
                             End If
-                            Wavefreq += 1
+                            Index += 1
                         End While
                     End If
                 ElseIf Mid(WaveformPfad, Len(WaveformPfad) - 6).ToLower = ".ixsaza" Then
-                    htlpstr1 = WaveStream.ReadLine
-                    kommapos = InStr(htlpstr1, ".")
-                    dppos = InStr(htlpstr1, ":")
+                    zeile = WaveStream.ReadLine
+                    kommapos = InStr(zeile, ".")
+                    dppos = InStr(zeile, ":")
                     ' The first line must read "major.minor:IXSAZA-WaverAD WaveForm File". For
                     ' "1.0:..." the dot is at position 2 and the colon at 4, which gives major 1
                     ' and minor 0.
-                    If kommapos > 1 And dppos > 1 And Mid(htlpstr1, dppos + 1) = "IXSAZA-WaverAD WaveForm File" Then
-                        Wavedaten = CInt(Val(Mid(htlpstr1, 1, kommapos - 1)))
-                        Wavevers = CInt(Val(Mid(htlpstr1, kommapos + 1, dppos - kommapos - 1)))
+                    If kommapos > 1 And dppos > 1 And Mid(zeile, dppos + 1) = "IXSAZA-WaverAD WaveForm File" Then
+                        VersMajor = CInt(Val(Mid(zeile, 1, kommapos - 1)))
+                        VersMinor = CInt(Val(Mid(zeile, kommapos + 1, dppos - kommapos - 1)))
                     Else
                         antwort = MsgBox(Text_FileNotValid, MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, Text_Warning)
                         WaveStream.Close()
@@ -147,7 +147,7 @@ Partial Public Class MainForm
                     End If
                     ' A file with a major version above 1 is refused before any page data is
                     ' touched.
-                    If Wavedaten > 1 Then
+                    If VersMajor > 1 Then
                         antwort = MsgBox(Text_ErrorNewFile, MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, Text_Warning)
                         WaveStream.Close()
                         Exit Sub
@@ -155,7 +155,7 @@ Partial Public Class MainForm
                     ' Skips the warning line. The next single character is the channel count, and
                     ' the rest of that same line is the page label, matching how saving writes
                     ' them.
-                    htlpstr1 = WaveStream.ReadLine
+                    zeile = WaveStream.ReadLine
                     Wertchar = " "
                     WaveStream.Read(Wertchar, 0, 1)
                     If CStr(Wertchar) = "1" Then
@@ -178,53 +178,53 @@ Partial Public Class MainForm
                     Dim caption As String
                     ' Each block starts with eight caption lines. The channel number and a dot are
                     ' put in front, and saving strips these two characters again with Mid(..., 3).
-                    For Wavefreq = 0 To 7
+                    For Index = 0 To 7
                         caption = [IF].ToString + "." + WaveStream.ReadLine
-                        IntF([IF], Wavefreq).Text = caption
+                        IntF([IF], Index).Text = caption
                     Next
-                    Wavefreq = 0
+                    Index = 0
                     DataMin(ActivePage, [IF]) = 128
                     DataMax(ActivePage, [IF]) = 128
-                    While Wavefreq < 8192 And WaveStream.EndOfStream = False
+                    While Index < 8192 And WaveStream.EndOfStream = False
                         ' Each sample is one character, read back with Asc as the counterpart of
                         ' the Chr used when saving.
                         WaveStream.Read(Wertchar, 0, 1)
-                        DataSet(ActivePage, [IF], Wavefreq) = CByte(Asc(CStr(Wertchar)))
-                        DataMin(ActivePage, [IF]) = Math.Min(DataMin(ActivePage, [IF]), DataSet(ActivePage, [IF], Wavefreq))
-                        DataMax(ActivePage, [IF]) = Math.Max(DataMax(ActivePage, [IF]), DataSet(ActivePage, [IF], Wavefreq))
-                        Wavefreq += 1
+                        DataSet(ActivePage, [IF], Index) = CByte(Asc(CStr(Wertchar)))
+                        DataMin(ActivePage, [IF]) = Math.Min(DataMin(ActivePage, [IF]), DataSet(ActivePage, [IF], Index))
+                        DataMax(ActivePage, [IF]) = Math.Max(DataMax(ActivePage, [IF]), DataSet(ActivePage, [IF], Index))
+                        Index += 1
                     End While
                     ' Rest des Feldes bitte leer machen
-                    If Wavefreq < 8192 Then
-                        While Wavefreq < 8192
-                            DataSet(ActivePage, [IF], Wavefreq) = 128
-                            Wavefreq += 1
+                    If Index < 8192 Then
+                        While Index < 8192
+                            DataSet(ActivePage, [IF], Index) = 128
+                            Index += 1
                         End While
                     Else
                         ' The second block is read only after the first one delivered all 8192
                         ' samples. This ReadLine ends the line the first block's samples were
                         ' written on.
                         If Multimode = False Then
-                            htlpstr1 = WaveStream.ReadLine
-                            For Wavefreq = 0 To 7
+                            zeile = WaveStream.ReadLine
+                            For Index = 0 To 7
                                 caption = "1." + WaveStream.ReadLine
-                                IntF(1, Wavefreq).Text = caption
+                                IntF(1, Index).Text = caption
                             Next
-                            Wavefreq = 0
+                            Index = 0
                             DataMin(ActivePage, 1) = 128
                             DataMax(ActivePage, 1) = 128
-                            While Wavefreq < 8192 And WaveStream.EndOfStream = False
+                            While Index < 8192 And WaveStream.EndOfStream = False
                                 WaveStream.Read(Wertchar, 0, 1)
-                                DataSet(ActivePage, 1, Wavefreq) = CByte(Asc(CStr(Wertchar)))
-                                DataMin(ActivePage, 1) = Math.Min(DataMin(ActivePage, 1), DataSet(ActivePage, 1, Wavefreq))
-                                DataMax(ActivePage, 1) = Math.Max(DataMax(ActivePage, 1), DataSet(ActivePage, 1, Wavefreq))
-                                Wavefreq += 1
+                                DataSet(ActivePage, 1, Index) = CByte(Asc(CStr(Wertchar)))
+                                DataMin(ActivePage, 1) = Math.Min(DataMin(ActivePage, 1), DataSet(ActivePage, 1, Index))
+                                DataMax(ActivePage, 1) = Math.Max(DataMax(ActivePage, 1), DataSet(ActivePage, 1, Index))
+                                Index += 1
                             End While
                             ' Rest des Feldes bitte leer machen
-                            If Wavefreq < 8192 Then
-                                While Wavefreq < 8192
-                                    DataSet(ActivePage, 1, Wavefreq) = 128
-                                    Wavefreq += 1
+                            If Index < 8192 Then
+                                While Index < 8192
+                                    DataSet(ActivePage, 1, Index) = 128
+                                    Index += 1
                                 End While
                             End If
                         End If
@@ -268,19 +268,17 @@ Partial Public Class MainForm
 
     Private Sub MenuClearWave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuClearWave.Click
         ' Clear wave
-        Dim IF1Black As Boolean
-        IF1Black = IF1Clicked
         Dim [IF] As Byte
         ' Picks the channel the same way as loading a single column: channel 1 unless IF1Clicked
         ' is set.
-        If IF1Black = False Then
+        If IF1Clicked = False Then
             [IF] = 1
         Else
             [IF] = 0
         End If
-        Dim Wavefreq As Integer
-        For Wavefreq = 0 To 8191
-            DataSet(ActivePage, [IF], Wavefreq) = 128
+        Dim Index As Integer
+        For Index = 0 To 8191
+            DataSet(ActivePage, [IF], Index) = 128
         Next
         ' Only the cleared channel's range is reset, and PageFilled is left unchanged.
         DataMin(ActivePage, [IF]) = 128
@@ -331,21 +329,21 @@ Partial Public Class MainForm
                     Dim WaveFileStream As New FileStream(WaveformPfad, FileMode.Create)
                     Dim writer As New StreamWriter(WaveFileStream)
                     writer.BaseStream.Seek(0, SeekOrigin.Begin)
-                    Dim Wavefreq As Integer
+                    Dim Index As Integer
                     If Mid(WaveformPfad, Len(WaveformPfad) - 3).ToLower = ".csv" Then
                         ' With both channels each line is "ch0,ch1". With one channel there is no
                         ' comma, so the loader reads the file back in single-column mode.
-                        For Wavefreq = 0 To 8191
+                        For Index = 0 To 8191
                             If SaveIF1 = True Then
-                                writer.Write(DataSet(ActivePage, 0, Wavefreq).ToString)
+                                writer.Write(DataSet(ActivePage, 0, Index).ToString)
                                 If SaveIF2 = True Then
-                                    writer.WriteLine("," + DataSet(ActivePage, 1, Wavefreq).ToString)
+                                    writer.WriteLine("," + DataSet(ActivePage, 1, Index).ToString)
                                 Else
                                     writer.WriteLine()
                                 End If
                             Else
                                 If SaveIF2 = True Then
-                                    writer.WriteLine(DataSet(ActivePage, 1, Wavefreq).ToString)
+                                    writer.WriteLine(DataSet(ActivePage, 1, Index).ToString)
                                 End If
                             End If
                         Next
@@ -363,13 +361,13 @@ Partial Public Class MainForm
                         End If
                         writer.WriteLine(PageLabel(ActivePage).Text)
                         If SaveIF1 = True Then
-                            For Wavefreq = 0 To 7
+                            For Index = 0 To 7
                                 ' Strips the two-character channel prefix that loading adds to
                                 ' each caption.
-                                writer.WriteLine(Mid(IntF(0, Wavefreq).Text, 3))
+                                writer.WriteLine(Mid(IntF(0, Index).Text, 3))
                             Next
-                            For Wavefreq = 0 To 8191
-                                writer.Write(Chr(DataSet(ActivePage, 0, Wavefreq)))
+                            For Index = 0 To 8191
+                                writer.Write(Chr(DataSet(ActivePage, 0, Index)))
                             Next
                             ' The line break between the blocks is consumed by the loader's
                             ' ReadLine before it reads the second caption block.
@@ -378,11 +376,11 @@ Partial Public Class MainForm
                             End If
                         End If
                         If SaveIF2 = True Then
-                            For Wavefreq = 0 To 7
-                                writer.WriteLine(Mid(IntF(1, Wavefreq).Text, 3))
+                            For Index = 0 To 7
+                                writer.WriteLine(Mid(IntF(1, Index).Text, 3))
                             Next
-                            For Wavefreq = 0 To 8191
-                                writer.Write(Chr(DataSet(ActivePage, 1, Wavefreq)))
+                            For Index = 0 To 8191
+                                writer.Write(Chr(DataSet(ActivePage, 1, Index)))
                             Next
                         End If
                     End If
@@ -458,10 +456,10 @@ Partial Public Class MainForm
 
     Private Sub MenuClearPage_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuClearPage.Click
         ' Clear page
-        Dim Wavefreq As Integer
-        For Wavefreq = 0 To 8191
-            DataSet(ActivePage, 0, Wavefreq) = 128
-            DataSet(ActivePage, 1, Wavefreq) = 128
+        Dim Index As Integer
+        For Index = 0 To 8191
+            DataSet(ActivePage, 0, Index) = 128
+            DataSet(ActivePage, 1, Index) = 128
         Next
         DataMin(ActivePage, 0) = 128
         DataMax(ActivePage, 0) = 128
@@ -483,12 +481,12 @@ Partial Public Class MainForm
     End Sub
 
     Private Sub MenuSwapWave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuSwapWave.Click
-        Dim Wavefreq As Integer
+        Dim Index As Integer
         Dim temp0 As Byte
-        For Wavefreq = 0 To 8191
-            temp0 = DataSet(ActivePage, 0, Wavefreq)
-            DataSet(ActivePage, 0, Wavefreq) = DataSet(ActivePage, 1, Wavefreq)
-            DataSet(ActivePage, 1, Wavefreq) = temp0
+        For Index = 0 To 8191
+            temp0 = DataSet(ActivePage, 0, Index)
+            DataSet(ActivePage, 0, Index) = DataSet(ActivePage, 1, Index)
+            DataSet(ActivePage, 1, Index) = temp0
         Next
         ' Swapping the stored min and max avoids rescanning the 8192 samples.
         temp0 = DataMin(ActivePage, 0)
