@@ -277,7 +277,7 @@ Public Class WaveModify
 
     Private Sub Grid_Modify_CellValueChanged(ByVal sender As Object, ByVal e As System.Windows.Forms.DataGridViewCellEventArgs) Handles Grid_Modify.CellValueChanged
 
-        Dim Term, typ As Byte
+        Dim typ As Byte
         Dim time As Integer
         Dim correct As Boolean
         Dim ModTempStr As String
@@ -799,10 +799,10 @@ Public Class WaveModify
 
     Private Sub EvaluateModification()
 
-        Dim Term, IntFace, BitNr, DisMaske As Byte
+        Dim IntFace, BitMaske, DisMaske As Byte
         Dim formel, ModTempStr, ModFormel As String
-        Dim time, ExportValue, RangeEnde, start As Integer
-        Dim i, j, AnzErg As Integer
+        Dim time, RangeEnde, start As Integer
+        Dim AnzErg As Integer
         Dim End_Zeit As Integer
         Dim ExportTemp(8191) As Double
         Dim ModRes As Integer
@@ -810,18 +810,18 @@ Public Class WaveModify
         Dim ModTempValue, OldValue As Double
         Dim AktRangeEnde(0) As RepeatEndTime
         Dim LCurs, RCurs, VoltGrid As Byte
-        Dim Zeile, Tempi, dummyi, SegStart As Integer
+        Dim Zeile, Tempi, Ebene, SegStart As Integer
         Dim VoltFaktor As Single
-        Dim correct As Boolean
+        Dim RepeatEnded As Boolean
 
         If R_Interface.Checked Then
             IntFace = C_Signal.SelectedIndex
         Else
             ' Single-bit list order is interface 0 bits 0–7, then interface 1 bits 0–7. Example:
-            ' index 11 gives interface 1, bit 3, BitNr 8, DisMaske 247.
+            ' index 11 gives interface 1, bit 3, BitMaske 8, DisMaske 247.
             IntFace = C_Signal.SelectedIndex \ 8
-            BitNr = System.Math.Pow(2, C_Signal.SelectedIndex Mod 8)
-            DisMaske = 255 - BitNr
+            BitMaske = System.Math.Pow(2, C_Signal.SelectedIndex Mod 8)
+            DisMaske = 255 - BitMaske
         End If
 
         LCurs = MainForm.LinksM
@@ -893,7 +893,7 @@ Public Class WaveModify
                                 Tempi = EvaluateTime(ModTempStr)
                             End If
                             If Tempi < 0 Then Tempi = 0
-                            AktRangeEnde(AnzErg).time = System.Convert.ToInt32(Math.Floor(SegStart + Tempi))
+                            AktRangeEnde(AnzErg).time = SegStart + Tempi
                             '----------------------------------------------------------------
                         End If
                         Zeile = 0
@@ -910,17 +910,17 @@ Public Class WaveModify
                     End If
                     If Tempi < 0 Then Tempi = 0
 
-                    RangeEnde = System.Convert.ToInt32(Math.Floor(SegStart + Tempi))
+                    RangeEnde = SegStart + Tempi
 
                     If formel = "" Then formel = "0"
 
                     formel = FormelReplace(formel, VoltGrid, SegStart, Tempi, RangeEnde)
 
-                    correct = False
+                    RepeatEnded = False
                     Do While time < End_Zeit And _
                              time < RangeEnde And _
                              ModValid And _
-                             Not correct
+                             Not RepeatEnded
                         'Durchlaufe seperat für jede Zeile den Datenbereich der zugrunde liegt
                         ModTempStr = EinzelReplaceX(formel, "t", time.ToString, True)
                         ModTempStr = EinzelReplaceX(ModTempStr, "x", (time - start).ToString, True)
@@ -946,16 +946,16 @@ Public Class WaveModify
                         'Schauen ob der Zeitpunkt gerade der Endzeitpunkt eines
                         'Repeats ist. Falls ja wird Zeile auf den zugehörigen Repeat- Wert gesetzt
                         'und die Schleife beendet.
-                        For dummyi = 1 To AnzErg
+                        For Ebene = 1 To AnzErg
                             ' When time hits a pushed repeat end, evaluation resumes at the "@"
                             ' row itself, and the Zeile + 1 below moves on to the row after it.
                             ' Entries above that level are dropped, so nested repeats end together
                             ' with their enclosing one.
-                            If time = AktRangeEnde(dummyi).time Then
-                                Zeile = AktRangeEnde(dummyi).zeile
-                                ReDim Preserve AktRangeEnde(dummyi - 1)
-                                AnzErg = dummyi - 1
-                                correct = True
+                            If time = AktRangeEnde(Ebene).time Then
+                                Zeile = AktRangeEnde(Ebene).zeile
+                                ReDim Preserve AktRangeEnde(Ebene - 1)
+                                AnzErg = Ebene - 1
+                                RepeatEnded = True
                                 Exit For
                             End If
                         Next
@@ -1003,7 +1003,7 @@ Public Class WaveModify
                     ' The Integer assignment rounds the new value to the nearest whole number.
                     ModRes = ExportTemp(time)
                 Else
-                    DigBit = (DataSet(ActivePage, IntFace, time) And BitNr) / BitNr
+                    DigBit = (DataSet(ActivePage, IntFace, time) And BitMaske) / BitMaske
                     ' In bit mode any new value of 0.5 or more counts as 1.
                     If ExportTemp(time) >= 0.5 Then ModRes = 1
                     If ExportTemp(time) < 0.5 Then ModRes = 0
@@ -1041,7 +1041,7 @@ Public Class WaveModify
                 ElseIf VoltGrid = 1 Then
                 Else
                     'Hier muß der neue Wert entsprechend des gesetzten Bytes an der bitnummer eingefügt werden
-                    ModTempValue = (DataSet(ActivePage, IntFace, time) And DisMaske) Or ((Math.Round(ModTempValue) And 1) * BitNr)
+                    ModTempValue = (DataSet(ActivePage, IntFace, time) And DisMaske) Or ((Math.Round(ModTempValue) And 1) * BitMaske)
                 End If
 
                 If VoltGrid = 0 Then
@@ -1074,7 +1074,7 @@ Public Class WaveModify
     Private Sub B_Implement_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles B_Implement.Click
 
         Dim time As Integer
-        Dim IntFace, BitNr, Disbit As Byte
+        Dim IntFace As Byte
         Dim start, End_Zeit As Integer
         Dim LCurs, RCurs As Byte
 
