@@ -133,15 +133,6 @@ Public Class FFTForm
     End Structure
 
 
-    Private Sub doFFT1()
-    End Sub
-
-    Private Sub doFFT2()
-    End Sub
-
-    Private Sub doFFT4()
-    End Sub
-
     Private Function ComplAdd(ByVal a As Complex, ByVal b As Complex) As Complex    'Complexe Addition
         ComplAdd.r = a.r + b.r : ComplAdd.i = a.i + b.i
     End Function
@@ -181,13 +172,13 @@ Public Class FFTForm
         If L_ALinLog.Text = LLOG And FFTmax > 0 Then
             ' Values are floored at FFTmax/100000 before conversion. 10*log10 of that ratio is
             ' -50, so the log plot spans -50 to 0 with FFTmax at 0.
-            Dim RefernceVolt As Double = 1.0 / 100000 * FFTmax
+            Dim ReferenceVolt As Double = 1.0 / 100000 * FFTmax
             For i = 0 To AnzFFT - 1
                 'Change to LOG
-                If FFTWert(i) < RefernceVolt Then FFTWert(i) = RefernceVolt
+                If FFTWert(i) < ReferenceVolt Then FFTWert(i) = ReferenceVolt
                 FFTWert(i) = 10 * Math.Log10(FFTWert(i) / FFTmax)
             Next
-            If FFTmin < RefernceVolt Then FFTmin = 10 * Math.Log10(RefernceVolt / FFTmax) Else FFTmin = 10 * Math.Log10(FFTmin / FFTmax)
+            If FFTmin < ReferenceVolt Then FFTmin = 10 * Math.Log10(ReferenceVolt / FFTmax) Else FFTmin = 10 * Math.Log10(FFTmin / FFTmax)
             FFTmax = 0
         End If
     End Sub
@@ -698,9 +689,8 @@ Public Class FFTForm
     End Sub
 
     Private Sub FFTAnzeige_MouseMove(ByVal sender As Object, ByVal e As System.Windows.Forms.MouseEventArgs) Handles FFTAnzeige.MouseMove
-        Dim g As Graphics, Tmp As Single, ValX As Double, X As Integer, ValY As Double, Y As Integer
-        ' The bound reduces to FFTAnzeige.Width - 1.
-        X = e.X : If X > FFTAnzeige.Width - ANZYRANDOB + ANZYRANDOB - 1 Then X = FFTAnzeige.Width - ANZYRANDOB + ANZYRANDOB - 1
+        Dim g As Graphics, ValX As Double, X As Integer, ValY As Double, Y As Integer
+        X = e.X : If X > FFTAnzeige.Width - 1 Then X = FFTAnzeige.Width - 1
         If X < ANZYRANDOB Then X = ANZYRANDOB
         ValX = ValuefromX(X)
         ' The cursor is drawn on a clone so that FFTscreen keeps no cursor marks for MouseLeave

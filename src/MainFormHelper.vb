@@ -145,7 +145,6 @@ Partial Public Class MainForm
 
     Private Sub MenuUpload_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuUpload.Click
         Dim I As Byte
-        Dim BYT As Byte
         Dim T As Thread
         Dim Upl As TaskClass
         Dim SchetzwertSumme As Integer = 0
@@ -164,10 +163,9 @@ Partial Public Class MainForm
         Next I
         Me.Timer_Progress.Interval = Math.Max(1, CInt(SchetzwertSumme / 10))
         Me.L_Status.Text = Text_Uploading
-        ' The low three bits of ParamSR are set for the duration of the upload. The command at 230
-        ' sends ParamSR back as it was stored.
-        BYT = ParamSR Or &H7
-        Send_Doppelbyte(&H1, BYT)
+        ' The low three bits of ParamSR are set for the duration of the upload. The last command
+        ' below sends ParamSR back as it was stored.
+        Send_Doppelbyte(&H1, ParamSR Or &H7)
         Me.MenuUpload.Enabled = False
         Me.MenuStop.Enabled = False
         Me.MenuRun.Enabled = False
