@@ -221,9 +221,9 @@ Partial Public Class MainForm
     ''' </summary>
     Private Function IndexFromX(ByVal X As Integer, ByVal LinkerRand As Boolean, ByVal limit As Boolean) As Double
         If LinkerRand Then
-            IndexFromX = AnzVon + CDbl(X * AnzRange / (Anzeige.Width - 16))
+            IndexFromX = AnzVon + X * AnzRange / (Anzeige.Width - 16)
         Else
-            IndexFromX = AnzVon + CDbl((X + 1) * AnzRange / (Anzeige.Width - 16))
+            IndexFromX = AnzVon + (X + 1) * AnzRange / (Anzeige.Width - 16)
         End If
         ' Capping at 8191.999 keeps the floored index inside 0..8191.
         If limit And (IndexFromX >= 8192) Then IndexFromX = 8191.999

@@ -100,7 +100,7 @@ Public Class TurnKnob
         Dim Winkelspan As Double = WinkelMax - WinkelMin
         ' Maps Value linearly onto the sweep. Example with 0..255: Value 51 gives 240 - 0.2 * 300
         ' = 180 degrees, pointer to the left.
-        Dim DrawAngle As Double = WinkelMax - (CType(CInt(_Value) - _Minimum, Double) / CType(_Maximum - _Minimum, Double)) * Winkelspan
+        Dim DrawAngle As Double = WinkelMax - ((CInt(_Value) - _Minimum) / (_Maximum - _Minimum)) * Winkelspan
 
         'Zeiger zeichnen
         Dim StartX As Integer = CInt(Width / 2 + Width * 0.1 * Math.Cos(DrawAngle))
