@@ -262,7 +262,7 @@ Partial Public Class MainForm
     Private Sub MenuProjectLoad_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuProjectLoad.Click
         Dim result As MsgBoxResult
         Dim dot, i, j, k, versions, startnr, subver As Integer
-        Dim filename As String = "", [sbyte] As Byte
+        Dim filename As String = "", Konfig As Byte
         Dim delim(1) As Char
         Dim zeile, ctrlUnit As String
         Dim sr As System.IO.StreamReader
@@ -378,34 +378,34 @@ Partial Public Class MainForm
                 ' external trigger, &H02 sequenced, &H01 step. Example: 165 (&HA5) sets
                 ' C_Interface0, digital, R_50, manual and step. A value above 255 fails the Byte
                 ' conversion and ends in the read-error branch.
-                [sbyte] = Val(sr.ReadLine)
-                If (([sbyte] And &H80) = &H80) Then C_Interface0.Checked = True Else C_Interface0.Checked = False
-                If (([sbyte] And &H40) = &H40) Then C_Interface1.Checked = True Else C_Interface1.Checked = False
-                If (([sbyte] And &H20) = &H20) Then
+                Konfig = Val(sr.ReadLine)
+                If ((Konfig And &H80) = &H80) Then C_Interface0.Checked = True Else C_Interface0.Checked = False
+                If ((Konfig And &H40) = &H40) Then C_Interface1.Checked = True Else C_Interface1.Checked = False
+                If ((Konfig And &H20) = &H20) Then
                     R_Digital.Checked = True : R_Analog.Checked = False
                 Else
                     R_Digital.Checked = False : R_Analog.Checked = True
                 End If
-                If (([sbyte] And &H10) = &H10) Then
+                If ((Konfig And &H10) = &H10) Then
                     R_33.Checked = True : R_50.Checked = False
                 Else
                     R_33.Checked = False : R_50.Checked = True
                 End If
                 ' Step wins over Single when both bits are set. With neither bit set, the run mode
                 ' is continuous.
-                If (([sbyte] And 1) = 1) Then  ' Step
+                If ((Konfig And 1) = 1) Then  ' Step
                     R_Step.Checked = True
-                ElseIf (([sbyte] And &H8) = &H8) Then
+                ElseIf ((Konfig And &H8) = &H8) Then
                     R_Single.Checked = True
                 Else
                     R_Continuous.Checked = True
                 End If
-                If (([sbyte] And 4) = 4) Then
+                If ((Konfig And 4) = 4) Then
                     R_Manuell.Checked = True : R_Extern.Checked = False
                 Else
                     R_Manuell.Checked = False : R_Extern.Checked = True
                 End If
-                If (([sbyte] And 2) = 2) Then
+                If ((Konfig And 2) = 2) Then
                     C_Sequenced.Checked = True
                 Else
                     C_Sequenced.Checked = False

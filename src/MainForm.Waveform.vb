@@ -36,7 +36,7 @@ Partial Public Class MainForm
                 Dim kommapos, dppos, VersMinor As Integer
                 Dim wert As Double
                 Dim Wertchar(1) As Char
-                Dim [IF] As Byte
+                Dim IntFace As Byte
                 If Mid(WaveformPfad, Len(WaveformPfad) - 3).ToLower = ".csv" Then
                     zeile = WaveStream.ReadLine
                     ' A first line without a comma puts the whole file in single-column mode. Any
@@ -51,15 +51,15 @@ Partial Public Class MainForm
                     ' A single column goes to channel 1 unless IF1Clicked is set, in which case it
                     ' goes to channel 0. Two columns always fill both channels.
                     If DatCSVmode = True And Multimode = False Then
-                        [IF] = 1
+                        IntFace = 1
                     Else
-                        [IF] = 0
+                        IntFace = 0
                     End If
                     If DatCSVmode = True Then
                         ' Min and max start at the midline value 128, so the recorded range always
                         ' includes 128 even when every sample lies above or below it.
-                        DataMin(ActivePage, [IF]) = 128
-                        DataMax(ActivePage, [IF]) = 128
+                        DataMin(ActivePage, IntFace) = 128
+                        DataMax(ActivePage, IntFace) = 128
                     Else
                         DataMin(ActivePage, 0) = 128
                         DataMax(ActivePage, 0) = 128
@@ -83,9 +83,9 @@ Partial Public Class MainForm
                             wert = Val(zeile)
                             If wert < 0 Then : wert = 0 : End If
                             If wert >= 255 Then : wert = 255 : End If
-                            DataSet(ActivePage, [IF], Index) = CByte(wert)
-                            DataMin(ActivePage, [IF]) = Math.Min(DataMin(ActivePage, [IF]), DataSet(ActivePage, [IF], Index))
-                            DataMax(ActivePage, [IF]) = Math.Max(DataMax(ActivePage, [IF]), DataSet(ActivePage, [IF], Index))
+                            DataSet(ActivePage, IntFace, Index) = CByte(wert)
+                            DataMin(ActivePage, IntFace) = Math.Min(DataMin(ActivePage, IntFace), DataSet(ActivePage, IntFace, Index))
+                            DataMax(ActivePage, IntFace) = Math.Max(DataMax(ActivePage, IntFace), DataSet(ActivePage, IntFace, Index))
                         Else
                             ' The line is split at the first comma, and an empty field on either
                             ' side counts as 0. For example, ",40" gives 0 and 40, and "12," gives
@@ -122,7 +122,7 @@ Partial Public Class MainForm
                     If Index < 8192 Then
                         While Index < 8192
                             If DatCSVmode = True Then
-                                DataSet(ActivePage, [IF], Index) = 128
+                                DataSet(ActivePage, IntFace, Index) = 128
                             Else
                                 DataSet(ActivePage, 0, Index) = 128
                                 DataSet(ActivePage, 1, Index) = 128
@@ -171,33 +171,33 @@ Partial Public Class MainForm
                     ' A one-channel file fills channel 1 unless IF1Clicked is set. A two-channel
                     ' file always fills channel 0 first.
                     If Multimode = True And IF1Clicked = False Then
-                        [IF] = 1
+                        IntFace = 1
                     Else
-                        [IF] = 0
+                        IntFace = 0
                     End If
                     Dim caption As String
                     ' Each block starts with eight caption lines. The channel number and a dot are
                     ' put in front, and saving strips these two characters again with Mid(..., 3).
                     For Index = 0 To 7
-                        caption = [IF].ToString + "." + WaveStream.ReadLine
-                        IntF([IF], Index).Text = caption
+                        caption = IntFace.ToString + "." + WaveStream.ReadLine
+                        IntF(IntFace, Index).Text = caption
                     Next
                     Index = 0
-                    DataMin(ActivePage, [IF]) = 128
-                    DataMax(ActivePage, [IF]) = 128
+                    DataMin(ActivePage, IntFace) = 128
+                    DataMax(ActivePage, IntFace) = 128
                     While Index < 8192 And WaveStream.EndOfStream = False
                         ' Each sample is one character, read back with Asc as the counterpart of
                         ' the Chr used when saving.
                         WaveStream.Read(Wertchar, 0, 1)
-                        DataSet(ActivePage, [IF], Index) = CByte(Asc(CStr(Wertchar)))
-                        DataMin(ActivePage, [IF]) = Math.Min(DataMin(ActivePage, [IF]), DataSet(ActivePage, [IF], Index))
-                        DataMax(ActivePage, [IF]) = Math.Max(DataMax(ActivePage, [IF]), DataSet(ActivePage, [IF], Index))
+                        DataSet(ActivePage, IntFace, Index) = CByte(Asc(CStr(Wertchar)))
+                        DataMin(ActivePage, IntFace) = Math.Min(DataMin(ActivePage, IntFace), DataSet(ActivePage, IntFace, Index))
+                        DataMax(ActivePage, IntFace) = Math.Max(DataMax(ActivePage, IntFace), DataSet(ActivePage, IntFace, Index))
                         Index += 1
                     End While
                     ' Rest des Feldes bitte leer machen
                     If Index < 8192 Then
                         While Index < 8192
-                            DataSet(ActivePage, [IF], Index) = 128
+                            DataSet(ActivePage, IntFace, Index) = 128
                             Index += 1
                         End While
                     Else
@@ -268,21 +268,21 @@ Partial Public Class MainForm
 
     Private Sub MenuClearWave_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuClearWave.Click
         ' Clear wave
-        Dim [IF] As Byte
+        Dim IntFace As Byte
         ' Picks the channel the same way as loading a single column: channel 1 unless IF1Clicked
         ' is set.
         If IF1Clicked = False Then
-            [IF] = 1
+            IntFace = 1
         Else
-            [IF] = 0
+            IntFace = 0
         End If
         Dim Index As Integer
         For Index = 0 To 8191
-            DataSet(ActivePage, [IF], Index) = 128
+            DataSet(ActivePage, IntFace, Index) = 128
         Next
         ' Only the cleared channel's range is reset, and PageFilled is left unchanged.
-        DataMin(ActivePage, [IF]) = 128
-        DataMax(ActivePage, [IF]) = 128
+        DataMin(ActivePage, IntFace) = 128
+        DataMax(ActivePage, IntFace) = 128
         PageNeedUpdate(ActivePage) = True
         If HWda = True Then
             MenuUpload.Enabled = True
