@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 18, 19 and 20: connection, upload and run, the device read back through its stand-in.
+''' Connection, upload and run, the device read back through its stand-in.
 ''' </summary>
 Public Class DeviceTests
 

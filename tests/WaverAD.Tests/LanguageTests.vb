@@ -2,7 +2,7 @@ Imports System.IO
 Imports Microsoft.Win32
 
 ''' <summary>
-''' Jobs 2, 3, 4 and 12: first start with language and licence, the Options dialog, the Info
+''' First start with language and licence, the Options dialog, the Info
 ''' dialog and renaming a page and a signal.
 ''' </summary>
 Public Class LanguageTests

@@ -1,7 +1,7 @@
 Imports System.IO
 
 ''' <summary>
-''' Jobs 9 and 10: a new project, and a project saved and loaded back; the files that are refused.
+''' A new project, and a project saved and loaded back; the files that are refused.
 ''' </summary>
 Public Class ProjectTests
 

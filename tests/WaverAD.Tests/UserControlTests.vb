@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 16 and 17: user controls through the Add Control dialog and the User Control Console,
+''' User controls through the Add Control dialog and the User Control Console,
 ''' and the extension address programming; what they send read back from the device stand-in.
 ''' </summary>
 Public Class UserControlTests

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 11, 13 and 15: the view, the settings with the registers they send, and the FFT window.
+''' The view, the settings with the registers they send, and the FFT window.
 ''' </summary>
 Public Class ViewTests
 

@@ -1,5 +1,5 @@
 ''' <summary>
-''' Jobs 6, 7 and 8: waveform files, clear, swap; and job 5, Exit.
+''' Waveform files, clear, swap; and Exit.
 ''' </summary>
 Public Class WaveFileTests
 

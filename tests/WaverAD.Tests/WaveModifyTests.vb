@@ -1,5 +1,5 @@
 ''' <summary>
-''' Job 14: the Edit Waveform window, its formulas evaluated by the script control stand-in.
+''' The Edit Waveform window, its formulas evaluated by the script control stand-in.
 ''' </summary>
 Public Class WaveModifyTests
 
