@@ -263,7 +263,7 @@ Partial Public Class MainForm
         Dim result As MsgBoxResult
         Dim dot, i, j, k, versions, startnr, subver As Integer
         Dim filename As String = "", Konfig As Byte
-        Dim delim(1) As Char
+        Dim Wertchar(1) As Char
         Dim zeile, ctrlUnit As String
         Dim sr As System.IO.StreamReader
         Dim ctrlTyp, ctrlAByte, ctrlButVal, ctrlMaxDat, ctrlMinDat As Byte
@@ -303,7 +303,7 @@ Partial Public Class MainForm
 
                 ' This is a one-character buffer for the raw sample reads; the String converts to
                 ' a Char array of length 1.
-                delim = " "
+                Wertchar = " "
                 'Headerdaten lesen
                 zeile = sr.ReadLine
                 dot = InStr(zeile, ".", CompareMethod.Binary)
@@ -435,8 +435,8 @@ Partial Public Class MainForm
                         ' other header means the channel is empty and is filled with 128.
                         If Strings.Right(zeile, 1) = ":" Then
                             For k = 0 To 8191
-                                sr.Read(delim, 0, 1)
-                                DataSet(i, j, k) = CByte(Asc(New String(delim)))
+                                sr.Read(Wertchar, 0, 1)
+                                DataSet(i, j, k) = CByte(Asc(New String(Wertchar)))
                                 DataMin(i, j) = Math.Min(DataMin(i, j), DataSet(i, j, k))
                                 DataMax(i, j) = Math.Max(DataMax(i, j), DataSet(i, j, k))
                             Next k

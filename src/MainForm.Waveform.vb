@@ -397,17 +397,17 @@ Partial Public Class MainForm
     Private Sub MenuZoomIn_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuZoomIn.Click
         MenuZoomOut.Enabled = True
         MenuZoomFull.Enabled = True
-        Dim ArcTo As Integer  ' Festhalten, wohin gezoomt werden soll
+        Dim ZoomTo As Integer  ' Festhalten, wohin gezoomt werden soll
         ' The sample under AnzeigeX becomes the centre of the new view.
-        ArcTo = CInt(IndexFromX(AnzeigeX, True, True))
+        ZoomTo = CInt(IndexFromX(AnzeigeX, True, True))
         ' The window halves on each step, from 8192 down to 2, where zooming in is switched off.
         AnzRange /= 2
         If AnzRange <= 2 Then : MenuZoomIn.Enabled = False : End If
         Dim VonIndex As Integer
-        ' The window is centred on ArcTo and then pushed back inside 0..8191. With range 1024,
-        ' ArcTo 8000 gives 7488, which is clamped to 7168 so that AnzBis is 8191. ArcTo 100 gives
+        ' The window is centred on ZoomTo and then pushed back inside 0..8191. With range 1024,
+        ' ZoomTo 8000 gives 7488, which is clamped to 7168 so that AnzBis is 8191. ZoomTo 100 gives
         ' -412, which is clamped to 0.
-        VonIndex = CInt(ArcTo - (AnzRange / 2))
+        VonIndex = CInt(ZoomTo - (AnzRange / 2))
         If VonIndex < 0 Then : VonIndex = 0 : End If
         If VonIndex > 8191 - AnzRange + 1 Then : VonIndex = 8191 - AnzRange + 1 : End If
         AnzVon = VonIndex
@@ -421,8 +421,8 @@ Partial Public Class MainForm
 
     Private Sub MenuZoomOut_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles MenuZoomOut.Click
         MenuZoomIn.Enabled = True
-        Dim ArcTo As Integer  ' Festhalten, wohin gezoomt werden soll
-        ArcTo = CInt(IndexFromX(AnzeigeX, True, True))
+        Dim ZoomTo As Integer  ' Festhalten, wohin gezoomt werden soll
+        ZoomTo = CInt(IndexFromX(AnzeigeX, True, True))
         ' At 8192 the whole record is visible, so zoom out and full view are switched off, and the
         ' clamp puts the start at 0.
         AnzRange *= 2
@@ -431,7 +431,7 @@ Partial Public Class MainForm
             MenuZoomFull.Enabled = False
         End If
         Dim VonIndex As Integer
-        VonIndex = CInt(ArcTo - (AnzRange / 2))
+        VonIndex = CInt(ZoomTo - (AnzRange / 2))
         If VonIndex < 0 Then : VonIndex = 0 : End If
         If VonIndex > 8191 - AnzRange + 1 Then : VonIndex = 8191 - AnzRange + 1 : End If
         AnzVon = VonIndex

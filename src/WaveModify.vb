@@ -1277,7 +1277,7 @@ Public Class WaveModify
         Dim message As String
         Dim PosKomma, Doppelpunkt As Integer
         Dim Signalname As String
-        Dim RswNr As Boolean
+        Dim SingleWave As Boolean
         Dim CharChrArray(1) As Char
 
         readsuccess = False
@@ -1316,9 +1316,9 @@ Public Class WaveModify
                     ' A first line without a comma means one column, so only one waveform can be
                     ' selected.
                     If PosKomma = 0 Then
-                        RswNr = True
+                        SingleWave = True
                     Else
-                        RswNr = False
+                        SingleWave = False
                     End If
                 ElseIf Mid(Myfile, Len(Myfile) - 6).ToLower = ".ixsaza" Then
                     'Read Header
@@ -1346,9 +1346,9 @@ Public Class WaveModify
                     ' The first character of the third line decides the choice: "1" gives one list
                     ' entry, and "2" gives one entry per interface.
                     If New String(CharChrArray) = "1" Then
-                        RswNr = True
+                        SingleWave = True
                     ElseIf New String(CharChrArray) = "2" Then 'Single Bit
-                        RswNr = False
+                        SingleWave = False
                     Else
                         answer = MsgBox(Text_FileNotValid, MsgBoxStyle.Critical + MsgBoxStyle.OkCancel, Text_Warning)
                         InputFile.Close()
@@ -1358,7 +1358,7 @@ Public Class WaveModify
                 End If
                 InputFile.Close()
                 C_WaveSelect.Items.Clear()
-                If RswNr Then
+                If SingleWave Then
                     C_WaveSelect.Items.Add(Signalname)
                 Else
                     C_WaveSelect.Items.Add(Signalname & " (" & MainForm.C_Interface0.Text & ")")
