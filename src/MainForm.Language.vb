@@ -3,7 +3,7 @@ Partial Public Class MainForm
 
     Sub SetLanguage() '' Sprache der Applikation setzen
 
-        Dim liniCnt As Integer
+        Dim ProgVers As Integer
         Dim langver As Integer
         Dim dot, dp As Byte
         Dim strtmp As String
@@ -22,12 +22,12 @@ Partial Public Class MainForm
             strtmp = strfile.ReadLine() ''Version einlesen
             dot = InStr(strtmp, ".") ''Dot indentify
             dp = InStr(strtmp, ":") ''Dots indentify
-            ' The header must read "<version>.<line count>:KWL-WaverAD Language File". For
+            ' The header must read "<version>.<program version>:KWL-WaverAD Language File". For
             ' "1.3:KWL-WaverAD Language File", dot is 2 and dp is 4, so langver becomes 1 and
-            ' liniCnt becomes 3. An empty file gives InStr 0 and falls into the identifier error.
+            ' ProgVers becomes 3. An empty file gives InStr 0 and falls into the identifier error.
             If (dot > 1 And dp > 1 And Mid(strtmp, dp + 1) = "KWL-WaverAD Language File") Then ''Identifier OK
                 langver = CInt(Val(Mid(strtmp, 1, dot - 1))) ''Selected LanguageVersion
-                liniCnt = CInt(Val(Mid(strtmp, dot + 1, dp - dot - 1))) ''Actual language Version
+                ProgVers = CInt(Val(Mid(strtmp, dot + 1, dp - dot - 1))) ''Actual language Version
             Else ''Identifier error
                 antwort = MsgBox(Text_FileNotValid, MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, Text_Warning)
                 strfile.Close()
@@ -40,9 +40,9 @@ Partial Public Class MainForm
                 Exit Sub
             End If
 
-            ' Files with fewer than 3 in the line-count field are refused before any text is
+            ' Files with a program version below 3 are refused before any text is
             ' changed, so the interface stays in the previous language.
-            If (liniCnt < 3) Then
+            If (ProgVers < 3) Then
                 antwort = MsgBox(Text_ErrorOldFile, MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, Text_Warning)
                 strfile.Close()
                 Exit Sub
@@ -347,7 +347,7 @@ Partial Public Class MainForm
     Private Sub ReadOptions() '' Optionen aus File lesen
 
         Dim OptVer As Integer
-        Dim liniCnt As Integer
+        Dim ProgVers As Integer
         Dim dot, dp As Byte
         Dim strtmp As String
         Dim strfile As IO.StreamReader
@@ -368,7 +368,7 @@ Partial Public Class MainForm
             ' The header format is the same as for the language file, with the options identifier.
             If (dot > 1 And dp > 1 And Mid(strtmp, dp + 1) = "KWO-WaverAD Options File") Then ''Identifier OK
                 OptVer = CInt(Val(Mid(strtmp, 1, dot - 1))) ''Selected OptionsVersion
-                liniCnt = CInt(Val(Mid(strtmp, dot + 1, dp - dot - 1))) ''Actual Options Version
+                ProgVers = CInt(Val(Mid(strtmp, dot + 1, dp - dot - 1))) ''Actual Options Version
             Else ''Identifier error
                 antwort = MsgBox(Text_FileNotValid, MsgBoxStyle.OkCancel + MsgBoxStyle.Critical, Text_Warning)
                 strfile.Close()
