@@ -211,41 +211,41 @@ Public Class AddControl
     End Sub
 
     Private Sub T_MaxDVal_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_MaxDVal.TextChanged
-        Dim dummy As Double
+        Dim AnzWert As Double
         ' Only the knob (index 0) and the track bar have a scaled display value; for other types
         ' T_Value is hidden. Val reads leading digits with a period as decimal separator and
         ' returns 0 for other text.
         If C_ControlSelect.SelectedIndex = 0 Then
-            dummy = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), Drehknopf.Value)
+            AnzWert = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), Drehknopf.Value)
         Else
-            dummy = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), TrackBar.Value)
+            AnzWert = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), TrackBar.Value)
         End If
         ' Three decimals with the current culture's separator, e.g. 2.5 becomes 2.500.
-        T_Value.Text = dummy.ToString("F3")
+        T_Value.Text = AnzWert.ToString("F3")
     End Sub
 
     Private Sub T_MinDVal_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles T_MinDVal.TextChanged
-        Dim dummy As Double
+        Dim AnzWert As Double
         If C_ControlSelect.SelectedIndex = 0 Then
-            dummy = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), Drehknopf.Value)
+            AnzWert = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), Drehknopf.Value)
         Else
-            dummy = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), TrackBar.Value)
+            AnzWert = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), TrackBar.Value)
         End If
-        T_Value.Text = dummy.ToString("F3")
+        T_Value.Text = AnzWert.ToString("F3")
     End Sub
 
     Private Sub Drehknopf_KnobValueChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Drehknopf.KnobValueChanged
-        Dim dummy As Double
-        dummy = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), Drehknopf.Value)
-        T_Value.Text = dummy.ToString("F3")
+        Dim AnzWert As Double
+        AnzWert = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), Drehknopf.Value)
+        T_Value.Text = AnzWert.ToString("F3")
         ' The second byte is the raw data code, while T_Value shows the scaled display value.
         L_Byte2.Text = Drehknopf.Value.ToString
     End Sub
 
     Private Sub TrackBar_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles TrackBar.Scroll
-        Dim dummy As Double
-        dummy = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), TrackBar.Value)
-        T_Value.Text = dummy.ToString("F3")
+        Dim AnzWert As Double
+        AnzWert = AnzValFromDatVal(T_MinDat.Value, T_MaxDat.Value, Val(T_MinDVal.Text), Val(T_MaxDVal.Text), TrackBar.Value)
+        T_Value.Text = AnzWert.ToString("F3")
         L_Byte2.Text = TrackBar.Value.ToString
 
     End Sub

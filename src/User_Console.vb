@@ -63,13 +63,13 @@ Public Class User_Console
         Send_Doppelbyte(12, CByte(CtrlT(index).Value))
     End Sub
     Sub UserCombo(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Dim index, PPart As Byte
+        Dim index, ListIdx As Byte
         index = Val(Mid(sender.name, 3))
         ' SelectedIndex is -1 with no selection, and -1 does not fit a Byte.
-        PPart = CtrlC(index).SelectedIndex
+        ListIdx = CtrlC(index).SelectedIndex
         '----------------------- AD8xxx schicken
         Send_Doppelbyte(12, UserCtrl(index).AByte)
-        Send_Doppelbyte(12, UserCtrl(index).Werte(PPart))
+        Send_Doppelbyte(12, UserCtrl(index).Werte(ListIdx))
     End Sub
     Sub UserButt(ByVal sender As System.Object, ByVal e As System.EventArgs)
         Dim index As Byte
