@@ -340,7 +340,7 @@ Module EigeneDefs
     '=============================================================================
     Public Function Receive_Byte() As Byte
         Dim stat As Integer
-        Dim input As Byte, output As Byte
+        Dim input As Byte
         Dim anz As Integer
         If HWda Then
             stat = 0
@@ -350,9 +350,8 @@ Module EigeneDefs
             Loop
             FT_Status = FT_Read_Bytes(FT_Handle, input, 1, anz)         '1 byte to ram
             FT_Status = FT_GetQueueStatus(FT_Handle, stat)
-            output = input
         End If
-        Receive_Byte = output
+        Receive_Byte = input
     End Function
     '===================================================================================
     ' Address aktualisieren       

@@ -41,8 +41,8 @@ Partial Public Class MainForm
 
     Private Sub MainForm_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Dim RegTreeBase As RegistryKey 'Basis für Zugriff auf Registryeinträge
-        Dim PP As Byte
-        Dim AA As Byte
+        Dim Pagezähler As Byte
+        Dim IntFace As Byte
         Dim T As Integer
         Dim IsExit As Boolean = False
         Dim ProjektPath As String
@@ -144,15 +144,15 @@ Partial Public Class MainForm
         SetLanguage()
         ' This fills 8 pages × 2 channels × 8192 samples with 128, which is 131072 writes. Min and
         ' max equal the fill value, so an empty page has a flat range.
-        For PP = 0 To 7
-            PageNeedUpdate(PP) = True
-            PageFilled(PP) = False
-            For AA = 0 To 1 Step 1
+        For Pagezähler = 0 To 7
+            PageNeedUpdate(Pagezähler) = True
+            PageFilled(Pagezähler) = False
+            For IntFace = 0 To 1
                 For T = 0 To 8191
-                    DataSet(PP, AA, T) = 128
+                    DataSet(Pagezähler, IntFace, T) = 128
                 Next
-                DataMin(PP, AA) = 128
-                DataMax(PP, AA) = 128
+                DataMin(Pagezähler, IntFace) = 128
+                DataMax(Pagezähler, IntFace) = 128
             Next
         Next
         MakeLabels()

@@ -475,7 +475,7 @@ Partial Public Class MainForm
         Dim aktx As Integer
         Dim hochl As Integer
         Dim lasti As Integer
-        Dim ganzebh As Integer = Anzeige.Height - 0
+        Dim ganzebh As Integer = Anzeige.Height
 
         'Das ganze so, daß für die einzelnen Eckpunkte nur die Information über den
         'Signalverlauf des einzelnen Bits ausgewertet wird
