@@ -194,7 +194,7 @@ Public Class FFTForm
             ' Arrays are declared with upper bounds n and i, so each has one spare element past
             ' the data. i first serves as that bound and is then reused as the loop counter.
             Dim a(n) As Complex, d(i) As Complex, e(i) As Complex, g(i) As Complex
-            Dim a1 As Double
+            Dim Winkel As Double
             Dim h(i) As Complex
             For i = 0 To CInt(n / 2) - 1
                 d(i) = f(2 * i)
@@ -205,8 +205,8 @@ Public Class FFTForm
             For i = 0 To CInt(n / 2) - 1
                 ' Twiddle factor exp(-2*pi*j*i/n). The second half of the butterfly reuses it with
                 ' the opposite sign.
-                a1 = -2.0 * Math.PI * i / n
-                w.r = Math.Cos(a1) : w.i = Math.Sin(a1)
+                Winkel = -2.0 * Math.PI * i / n
+                w.r = Math.Cos(Winkel) : w.i = Math.Sin(Winkel)
                 a(i) = ComplAdd(g(i), ComplMlt(h(i), w))
                 a(i + n / 2) = ComplSub(g(i), ComplMlt(h(i), w))
             Next

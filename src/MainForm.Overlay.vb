@@ -116,7 +116,7 @@ Partial Public Class MainForm
         Dim screengraph As Graphics
         Dim pointX As Integer
 
-        Dim b1, b2, chipnr, bitnr As Byte
+        Dim LCurs, RCurs, chipnr, bitnr As Byte
         Dim ypos() As Integer = New Integer() {0, 0}
         Dim Breite As Integer
         Dim volt() As Single = New Single() {0, 0}
@@ -197,24 +197,24 @@ Partial Public Class MainForm
         End If
 
         ' Readouts follow the on-screen left and right cursor, not cursor 0 and 1.
-        b1 = LinksC()
-        b2 = RechtsC()
+        LCurs = LinksC()
+        RCurs = RechtsC()
 
-        Dim t0 As Double = CursorIdx(b1) / SampleFreq
+        Dim t0 As Double = CursorIdx(LCurs) / SampleFreq
 
         If TimeModeL Then
             L_TL.Text = timeconvert(t0)
         Else
-            L_TL.Text = Math.Floor(CursorIdx(b1)).ToString
+            L_TL.Text = Math.Floor(CursorIdx(LCurs)).ToString
         End If
 
-        L_TL.Left = Anzeige.Left + CursorX(b1) - L_TL.Width - 12
+        L_TL.Left = Anzeige.Left + CursorX(LCurs) - L_TL.Width - 12
         L_TL.Top = Anzeige.Bottom
 
-        Sticky(b1).Left = Anzeige.Left + CursorX(b1) - 12
-        Sticky(b1).Top = Anzeige.Bottom - 4
+        Sticky(LCurs).Left = Anzeige.Left + CursorX(LCurs) - 12
+        Sticky(LCurs).Top = Anzeige.Bottom - 4
 
-        Dim t1 As Double = CursorIdx(b2) / SampleFreq
+        Dim t1 As Double = CursorIdx(RCurs) / SampleFreq
 
         If TimeModeR Then
             L_TR.Text = timeconvert(t1)
@@ -222,16 +222,16 @@ Partial Public Class MainForm
             ' The left label floors and the right label shows ceiling minus 1, so both give
             ' inclusive sample indexes. For example, cursors at 10.0 and 20.0 read "10" and "19",
             ' and L_T reads 10.
-            L_TR.Text = (Math.Ceiling(CursorIdx(b2)) - 1).ToString
+            L_TR.Text = (Math.Ceiling(CursorIdx(RCurs)) - 1).ToString
         End If
 
-        L_TR.Left = Anzeige.Left + CursorX(b2) + 12
+        L_TR.Left = Anzeige.Left + CursorX(RCurs) + 12
         L_TR.Top = Anzeige.Bottom
 
-        Sticky(b2).Left = Anzeige.Left + CursorX(b2)
-        Sticky(b2).Top = Anzeige.Bottom - 4
+        Sticky(RCurs).Left = Anzeige.Left + CursorX(RCurs)
+        Sticky(RCurs).Top = Anzeige.Bottom - 4
 
-        L_T.Text = Math.Ceiling(CursorIdx(b2) - CursorIdx(b1)).ToString & " / " & timeconvert(t1 - t0)
+        L_T.Text = Math.Ceiling(CursorIdx(RCurs) - CursorIdx(LCurs)).ToString & " / " & timeconvert(t1 - t0)
         L_T.Left = L_TL.Right + (L_TR.Left - L_TL.Right) / 2 - (L_T.Width / 2)
         L_T.Top = Anzeige.Bottom + 15
 
@@ -243,8 +243,8 @@ Partial Public Class MainForm
 
 
         Dim sampleidx(1) As Integer
-        sampleidx(0) = Math.Floor(CursorIdx(b1))
-        sampleidx(1) = Math.Floor(CursorIdx(b2))
+        sampleidx(0) = Math.Floor(CursorIdx(LCurs))
+        sampleidx(1) = Math.Floor(CursorIdx(RCurs))
 
         ' A cursor may sit one past the last sample. Clamping to 8191 keeps both reads inside the
         ' 8192-sample page.
@@ -311,10 +311,10 @@ Partial Public Class MainForm
         'analoge cursor striche zeichnen
         If R_Analog.Checked Then
             'cursorstrich1
-            screengraph.DrawLine(cursdrawpen(b1), CursorX(b1), ypos(0), Anzeige.Width, ypos(0))
-            ' ypos keeps the cursor slot order of sampleidx, so ypos(0) is the level of b1's sample.
+            screengraph.DrawLine(cursdrawpen(LCurs), CursorX(LCurs), ypos(0), Anzeige.Width, ypos(0))
+            ' ypos keeps the cursor slot order of sampleidx, so ypos(0) is the level of LCurs's sample.
             ' Each line runs from its cursor to the right edge.
-            screengraph.DrawLine(cursdrawpen(b2), CursorX(b2), ypos(1), Anzeige.Width, ypos(1))
+            screengraph.DrawLine(cursdrawpen(RCurs), CursorX(RCurs), ypos(1), Anzeige.Width, ypos(1))
         End If
 
         screengraph.Dispose()
