@@ -32,8 +32,7 @@ Partial Public Class MainForm
             Dim DaHWGefunden As Boolean = False
             Dim anzahlgeraete As Integer
             Dim x As String = ""
-            Dim z As String = Chr(0)
-            FT_Status = FT_GetNumberOfDevices(anzahlgeraete, z, &H80000000)
+            FT_Status = FT_GetNumberOfDevices(anzahlgeraete, Chr(0), &H80000000)
             If anzahlgeraete > 0 Then
                 x = Strings.Space(16)
                 For i As Integer = 0 To (anzahlgeraete - 1)
